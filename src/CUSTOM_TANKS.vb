@@ -1,0 +1,114 @@
+Option Strict Off
+Option Explicit On
+
+Imports SymbolFactoryDotNet.Drawing
+Imports System.Drawing.Drawing2D
+Imports System.Drawing.SymbolStyle
+Imports Microsoft.Win32
+Imports SymbolFactoryDotNet
+Imports System.IntPtr
+
+Partial Class CUSTOM_TANKS
+    Inherits System.Windows.Forms.Form
+#Region "Windows Form Designer generated code "
+    ''' <summary>
+    ''' WithEvents lets handlers bind to these fields through Handles clauses. Assigning a new
+    ''' control to a field moves those handlers to the new instance and leaves the old one without
+    ''' them.
+    ''' </summary>
+    Friend WithEvents ListBox1 As System.Windows.Forms.ListBox
+    Friend WithEvents Button1 As System.Windows.Forms.Button
+    ''' <summary>
+    ''' ReSize1 is the component behind rescaling the layout with the window.
+    ''' </summary>
+    Friend WithEvents ReSize1 As LarcomAndYoung.Windows.Forms.ReSize
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents CutawayControl2 As SymbolFactoryDotNet.CutawayControl
+    Friend WithEvents GroupBox9 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label33 As System.Windows.Forms.Label
+    Friend WithEvents Label34 As System.Windows.Forms.Label
+    Friend WithEvents Label35 As System.Windows.Forms.Label
+    Friend WithEvents Label36 As System.Windows.Forms.Label
+    Friend WithEvents CutawayControl9 As SymbolFactoryDotNet.CutawayControl
+    Friend WithEvents GroupBox8 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label29 As System.Windows.Forms.Label
+    Friend WithEvents Label30 As System.Windows.Forms.Label
+    Friend WithEvents Label31 As System.Windows.Forms.Label
+    Friend WithEvents Label32 As System.Windows.Forms.Label
+    Friend WithEvents CutawayControl8 As SymbolFactoryDotNet.CutawayControl
+    Friend WithEvents GroupBox7 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label25 As System.Windows.Forms.Label
+    Friend WithEvents Label26 As System.Windows.Forms.Label
+    Friend WithEvents Label27 As System.Windows.Forms.Label
+    Friend WithEvents Label28 As System.Windows.Forms.Label
+    Friend WithEvents CutawayControl7 As SymbolFactoryDotNet.CutawayControl
+    Friend WithEvents GroupBox6 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label21 As System.Windows.Forms.Label
+    Friend WithEvents Label22 As System.Windows.Forms.Label
+    Friend WithEvents Label23 As System.Windows.Forms.Label
+    Friend WithEvents Label24 As System.Windows.Forms.Label
+    ''' <summary>
+    ''' Cutaway digits do not follow group digits. CutawayControl1 is declared in the GroupBox6 run
+    ''' and CutawayControl2 in the GroupBox1 run, so pair a tank graphic with its labels by the
+    ''' designer layout, not by number.
+    ''' </summary>
+    Friend WithEvents CutawayControl1 As SymbolFactoryDotNet.CutawayControl
+    ''' <summary>
+    ''' Label digits do follow group digits: group n owns Label(4n-3) to Label(4n). For GroupBox5
+    ''' that is Label17 to Label20, and for GroupBox20 it is Label77 to Label80.
+    ''' </summary>
+    Friend WithEvents GroupBox5 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Friend WithEvents Label19 As System.Windows.Forms.Label
+    Friend WithEvents Label20 As System.Windows.Forms.Label
+    Friend WithEvents CutawayControl6 As SymbolFactoryDotNet.CutawayControl
+    Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents CutawayControl5 As SymbolFactoryDotNet.CutawayControl
+    Friend WithEvents GroupBox3 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents CutawayControl4 As SymbolFactoryDotNet.CutawayControl
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents CutawayControl3 As SymbolFactoryDotNet.CutawayControl
+    ''' <summary>
+    ''' By that numbering, Label2 to Label4 complete GroupBox1's range, even though they are
+    ''' declared apart from Label1.
+    ''' </summary>
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox20 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label77 As System.Windows.Forms.Label
+    Friend WithEvents Label78 As System.Windows.Forms.Label
+    Friend WithEvents Label79 As System.Windows.Forms.Label
+    Friend WithEvents Label80 As System.Windows.Forms.Label
+    Friend WithEvents CutawayControl20 As SymbolFactoryDotNet.CutawayControl
+    Friend WithEvents GroupBox19 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label73 As System.Windows.Forms.Label
+    Friend WithEvents Label74 As System.Windows.Forms.Label
+    Friend WithEvents Label75 As System.Windows.Forms.Label
+    Friend WithEvents Label76 As System.Windows.Forms.Label
+    Friend WithEvents CutawayControl19 As SymbolFactoryDotNet.CutawayControl
+    Friend WithEvents GroupBox18 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label69 As System.Windows.Forms.Label
+    Friend WithEvents Label70 As System.Windows.Forms.Label
+    Friend WithEvents Label71 As System.Windows.Forms.Label
+    Friend WithEvents Label72 As System.Windows.Forms.Label
+    Friend WithEvents CutawayControl18 As SymbolFactoryDotNet.CutawayControl
+    Friend WithEvents GroupBox17 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label65 As System.Windows.Forms.Label
+    Friend WithEvents Label66 As System.Windows.Forms.Label
+#End Region
+End Class
