@@ -82,7 +82,7 @@ Public Class TANK_2
         SIUNITA = PROBE_GATEWAY.SIUNITS
 
 
-        System.IO.File.WriteAllLines(tmp, strArrayLine)
+        System.IO.File.WriteAllLines(tmp, CType(strArrayLine, String()))
         Timer1.Enabled = True
         ' Set while the form is open and cleared in TANK_2_FormClosing.
         PROBE_GATEWAY.TANK2_FL = 1
@@ -521,7 +521,7 @@ Public Class TANK_2
             strArrayLine(6) = T_DENSITY.Text
 
             tmp = PROBE_GATEWAY.locpath & "\um_PROBE\GatewayPC_NET\" & T_NAME.Text & ".txt"
-            System.IO.File.WriteAllLines(tmp, strArrayLine)
+            System.IO.File.WriteAllLines(tmp, CType(strArrayLine, String()))
             ' The file is written before this conversion, so a non-numeric ID leaves the record
             ' saved and then throws.
             tankid = strArrayLine(1)
@@ -571,7 +571,7 @@ Public Class TANK_2
             strArrayLine(5) = T_D.Text
             strArrayLine(6) = T_DENSITY.Text
 
-            System.IO.File.WriteAllLines(tmp, strArrayLine)
+            System.IO.File.WriteAllLines(tmp, CType(strArrayLine, String()))
             tankid = strArrayLine(1)
 
             PROBE_GATEWAY.SIUNITS = strArrayLine(3)
