@@ -47,6 +47,7 @@ Public Module Module1
 
     ''' <summary>Puts the distance x, in inches, into savmetr in metres.</summary>
     Public Sub FEETO(ByVal x As Single)
+        savmetr = x * 0.0254
     End Sub
 
     ''' <summary>Appends a line to the error log.</summary>
