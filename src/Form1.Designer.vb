@@ -25,6 +25,7 @@ Partial Class Form1
         Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(Form1))
         Me.MenuStrip1 = New System.Windows.Forms.MenuStrip()
+        Me.TANKSmenu = New System.Windows.Forms.ToolStripMenuItem()
         Me.ECHOmenu = New System.Windows.Forms.ToolStripMenuItem()
         Me.CALIBmenu = New System.Windows.Forms.ToolStripMenuItem()
         Me.MINImenu = New System.Windows.Forms.ToolStripMenuItem()
@@ -45,12 +46,17 @@ Partial Class Form1
         '
         'MenuStrip1
         '
-        Me.MenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ECHOmenu, Me.CALIBmenu, Me.MINImenu, Me.STATUSmenu, Me.VIEWmenu, Me.proflog})
+        Me.MenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.TANKSmenu, Me.ECHOmenu, Me.CALIBmenu, Me.MINImenu, Me.STATUSmenu, Me.VIEWmenu, Me.proflog})
         Me.MenuStrip1.Location = New System.Drawing.Point(0, 0)
         Me.MenuStrip1.Name = "MenuStrip1"
         Me.MenuStrip1.Size = New System.Drawing.Size(784, 24)
         Me.MenuStrip1.TabIndex = 0
         Me.MenuStrip1.Text = "MenuStrip1"
+        '
+        'TANKSmenu
+        '
+        Me.TANKSmenu.Name = "TANKSmenu"
+        Me.TANKSmenu.Text = "TANKS"
         '
         'ECHOmenu
         '
@@ -161,6 +167,7 @@ Partial Class Form1
 
     End Sub
     Friend WithEvents MenuStrip1 As System.Windows.Forms.MenuStrip
+    Friend WithEvents TANKSmenu As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ECHOmenu As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents CALIBmenu As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents MINImenu As System.Windows.Forms.ToolStripMenuItem

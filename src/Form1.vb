@@ -4,6 +4,11 @@
 ''' </summary>
 Public Class Form1
 
+    Private Sub TANKSmenu_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TANKSmenu.Click
+        tanks.Show()
+        tanks.Activate()
+    End Sub
+
     Private Sub ECHOmenu_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ECHOmenu.Click
         ' Form3_FormClosing undoes this.
         EchoProfile = 0

@@ -50,12 +50,30 @@ Public Module Module1
         savmetr = x * 0.0254
     End Sub
 
-    ''' <summary>Appends a line to the error log.</summary>
+    ''' <summary>A file of the data folder: the tank files, the custom tank index and the logs.</summary>
+    Public Function DataPath(ByVal file As String) As String
+        Return locpath & "\um_PROBE\GatewayPC_NET\" & file
+    End Function
+
+    ''' <summary>Appends the date and time, the error number and the message to the error log.</summary>
     Public Sub ErrLog(ByVal number As Integer, ByVal message As String)
+        IO.File.AppendAllText(DataPath("ERR_LOG.TXT"), DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss") & "  error " & number & "  " & message & Environment.NewLine)
     End Sub
 
-    ''' <summary>Returns 1 when name can be saved as a tank, else 0.</summary>
+    ''' <summary>
+    ''' Returns 1 when name can be saved as a tank: it is not empty and makes a valid file name.
+    ''' Otherwise it tells the user why and returns 0.
+    ''' </summary>
     Public Function CheckTank_name(ByVal name As String) As Integer
+        If name Is Nothing OrElse name.Trim() = "" Then
+            MsgBox("Enter the tank name")
+            Return 0
+        End If
+        ' The characters that no file name may hold, here or on Windows.
+        If name.IndexOfAny(IO.Path.GetInvalidFileNameChars()) >= 0 OrElse name.IndexOfAny("\/:*?""<>|".ToCharArray()) >= 0 Then
+            MsgBox("A tank name can not hold any of \ / : * ? "" < > |")
+            Return 0
+        End If
         Return 1
     End Function
 End Module

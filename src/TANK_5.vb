@@ -91,15 +91,15 @@ Public Class TANK_5
             If SIUNITS = 0 Then
                 feet = CSng(ss(4))
                 wysokosc = feet
-                feet = CSng(ss(5))
+                feet = CSng(ss(4))
                 srednica = feet
-                QM = CSng(ss(6))
+                QM = CSng(ss(5))
             ElseIf SIUNITS = 1 Then
                 feet = CSng(ss(4))
                 wysokosc = feet
-                feet = CSng(ss(5))
+                feet = CSng(ss(4))
                 srednica = feet
-                QM = CSng(ss(6))
+                QM = CSng(ss(5))
             End If
             MsgBox("Tank data added to custom data base")
         ElseIf CUSTOM = 5 Then
@@ -117,15 +117,15 @@ Public Class TANK_5
             If SIUNITS = 0 Then
                 feet = CSng(ss(4))
                 wysokosc = feet
-                feet = CSng(ss(5))
+                feet = CSng(ss(4))
                 srednica = feet
-                QM = CSng(ss(6))
+                QM = CSng(ss(5))
             ElseIf SIUNITS = 1 Then
                 feet = CSng(ss(4))
                 wysokosc = feet
-                feet = CSng(ss(5))
+                feet = CSng(ss(4))
                 srednica = feet
-                QM = CSng(ss(6))
+                QM = CSng(ss(5))
             End If
         End If
         Me.Close()

@@ -1,10 +1,4 @@
-Imports System.Reflection
-
 Public Class ControlTests
-
-    Private Shared Sub Click(ByVal c As Control, ByVal x As Integer, ByVal y As Integer)
-        GetType(Control).GetMethod("OnMouseClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(c, {New MouseEventArgs(MouseButtons.Left, 1, x, y, 0)})
-    End Sub
 
     <Fact>
     Public Sub EchoProfileClickGivesTheDistancesOfTheRowClicked()
@@ -16,7 +10,7 @@ Public Class ControlTests
                    Ui.Pump(50)
                    Dim point As Integer
                    AddHandler w.MSChart1.PointSelected, Sub(s, e) point = e.dataPoint
-                   Click(w.MSChart1, w.MSChart1.Width \ 2, w.MSChart1.Height \ 2)
+                   Ui.Raise(w.MSChart1, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, w.MSChart1.Width \ 2, w.MSChart1.Height \ 2, 0))
                    ' A row is 72 counts, and a = 72 makes it one inch.
                    Assert.InRange(point, 300, 400)
                    Assert.Equal(point * 72, markerD)

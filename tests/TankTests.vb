@@ -1,0 +1,93 @@
+Imports System.IO
+Imports SymbolFactoryDotNet
+
+Public Class TankTests
+
+    ''' <summary>Opens TANK_n as a double click on its picture in the tanks window does.</summary>
+    Private Shared Function OpenFromTanksWindow(ByVal n As Integer) As Form
+        Forms.tanks.Show()
+        Ui.Raise(Ui.Find(Of StandardControl)(Forms.tanks, "StandardControl" & n), "OnDoubleClick", EventArgs.Empty)
+        Ui.Pump(30)
+        Return Ui.Window("TANK_" & n)
+    End Function
+
+    <Fact>
+    Public Sub EachTankOpensShowsItsFileAndSavesANewTank()
+        Ui.Run(Sub()
+                   Dim data As String = Ui.FreshData()
+                   CUSTOM = 0
+                   For n As Integer = 1 To 8
+                       Dim w As Form = OpenFromTanksWindow(n)
+                       Assert.True(w.Visible)
+                       Assert.False(Forms.tanks.Visible)
+                       Ui.Find(Of Button)(w, "Button1").PerformClick()
+                       Assert.Equal("TANK_" & n, Ui.Find(Of TextBox)(w, "T_NAME").Text)
+                       Assert.Equal(CStr(n), Ui.Find(Of TextBox)(w, "T_ID").Text)
+                       Ui.Find(Of TextBox)(w, "T_NAME").Text = "NEW" & n
+                       Ui.Find(Of TextBox)(w, "T_MATERIAL").Text = "BRINE"
+                       Dim said As List(Of String) = Ui.Answering(Sub() Ui.Find(Of Button)(w, "Button2").PerformClick())
+                       Assert.Equal({"Tank data added to custom data base"}, said)
+                       Dim saved() As String = File.ReadAllLines(Path.Combine(data, "NEW" & n & ".txt"))
+                       Assert.Equal(File.ReadAllLines(Path.Combine(data, "TANK_" & n & ".txt")).Length, saved.Length)
+                       Assert.Equal({"NEW" & n, CStr(n), "BRINE"}, saved.Take(3))
+                       Assert.Equal("NEW" & n & "  ID=" & n, File.ReadAllLines(Path.Combine(data, "TNK_IDX.TXT")).Last())
+                       Assert.False(w.Visible)
+                   Next
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ANameThatMakesNoFileNameIsRefusedAndNothingIsWritten()
+        Ui.Run(Sub()
+                   Dim data As String = Ui.FreshData()
+                   CUSTOM = 0
+                   For n As Integer = 1 To 8
+                       Dim w As Form = OpenFromTanksWindow(n)
+                       Ui.Find(Of Button)(w, "Button1").PerformClick()
+                       For Each name As String In {"", "  ", "A/B", "C:D"}
+                           Ui.Find(Of TextBox)(w, "T_NAME").Text = name
+                           Dim said As List(Of String) = Ui.Answering(Sub() Ui.Find(Of Button)(w, "Button2").PerformClick())
+                           Assert.Single(said)
+                           Assert.True(w.Visible)
+                       Next
+                       w.Close()
+                   Next
+                   Assert.Equal(8, Directory.GetFiles(data).Length)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub EachTickSetsTheCutawayToTheLevelOfTheTanksSensor()
+        Ui.Run(Sub()
+                   Ui.FreshData()
+                   CUSTOM = 0
+                   Forms.Form1.MSChart2.Data = "40"
+                   For n As Integer = 1 To 8
+                       Dim w As Form = OpenFromTanksWindow(n)
+                       Dim cutaway As CutawayControl = Ui.Find(Of CutawayControl)(w, "CutawayControl1")
+                       Ui.Find(Of Timer)(w, "Timer1").Interval = 20
+                       SensorID = 0
+                       Ui.Pump(80)
+                       Assert.Equal(0.0F, cutaway.Level)
+                       SensorID = n
+                       Ui.Pump(80)
+                       ' TANK_8 shows the space above the level.
+                       Assert.Equal(If(n = 8, 60.0F, 40.0F), cutaway.Level)
+                   Next
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AFailedConversionIsWrittenToTheErrorLog()
+        Ui.Run(Sub()
+                   Dim data As String = Ui.FreshData()
+                   CUSTOM = 0 : SIUNITS = 0 : SenFrq = 64 : switchP = 0
+                   f64a = 0 : f64b = 0 : ETCdist = 10 : FTCdist = 10
+                   Dim w As Form = OpenFromTanksWindow(1)
+                   SensorID = 1
+                   Ui.Pump(1200)
+                   Assert.Contains("error 3", File.ReadAllText(Path.Combine(data, "ERR_LOG.TXT")))
+               End Sub)
+    End Sub
+
+End Class
