@@ -195,4 +195,125 @@ Partial Class CUSTOM_TANKS
         MyBase.Dispose(Disposing)
     End Sub
 #End Region
+
+    ' The tank of each of the twenty panels: its ID (-1 for none), its height and the unit flag of
+    ' its file; and the panel's labels, by the text the designer gives them (Tank ID, Level %,
+    ' Material, Space, Level), as their numbers run in another order from GroupBox2 on.
+    Private ReadOnly panelLabels(19) As Dictionary(Of String, Label)
+    Private ReadOnly panelID(19) As Integer
+    Private ReadOnly panelHeight(19) As Single
+    Private ReadOnly panelUnits(19) As Integer
+
+    Private Sub CUSTOM_TANKS_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        For n As Integer = 1 To 20
+            panelLabels(n - 1) = Panel(n).Controls.OfType(Of Label)().ToDictionary(Function(l) l.Text)
+        Next
+        ListTanks()
+        Timer1.Enabled = True
+        ' tanks_Load reads this to close this window first.
+        custom_tanks_l = 1
+    End Sub
+
+    Private Sub CUSTOM_TANKS_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+        Timer1.Enabled = False
+        custom_tanks_l = 0
+    End Sub
+
+    ''' <summary>The tank name of an index line "NAME  ID=n".</summary>
+    Private Shared Function TankName(ByVal line As String) As String
+        Dim i As Integer = line.LastIndexOf("  ID=")
+        If i < 0 Then Return line
+        Return line.Substring(0, i)
+    End Function
+
+    ''' <summary>Lists the tanks of TNK_IDX.TXT and shows the first twenty in the panels.</summary>
+    Private Sub ListTanks()
+        ListBox1.Items.Clear()
+        If IO.File.Exists(DataPath("TNK_IDX.TXT")) Then
+            For Each line As String In IO.File.ReadAllLines(DataPath("TNK_IDX.TXT"))
+                If line.Trim() <> "" Then ListBox1.Items.Add(line)
+            Next
+        End If
+        For n As Integer = 1 To 20
+            Dim group As Control = Panel(n)
+            panelID(n - 1) = -1
+            Dim tfile As String = ""
+            If n <= ListBox1.Items.Count Then tfile = DataPath(TankName(ListBox1.Items(n - 1)) & ".txt")
+            group.Visible = tfile <> "" AndAlso IO.File.Exists(tfile)
+            If group.Visible Then
+                Dim ss() As String = IO.File.ReadAllLines(tfile)
+                group.Text = ss(0)
+                panelID(n - 1) = CInt(ss(1))
+                panelUnits(n - 1) = CInt(ss(3))
+                panelHeight(n - 1) = CSng(ss(4))
+                panelLabels(n - 1)("Tank ID").Text = "Tank ID " & ss(1)
+                panelLabels(n - 1)("Material").Text = "Material " & ss(2)
+            End If
+        Next
+    End Sub
+
+    Private Function Panel(ByVal n As Integer) As GroupBox
+        Return CType(Controls.Find("GroupBox" & n, True)(0), GroupBox)
+    End Function
+
+    ''' <summary>Refreshes the panels of the current sensor's tank from the main window's level.</summary>
+    Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
+        Dim level As Single = Form1.MSChart2.Data
+        For n As Integer = 1 To 20
+            If panelID(n - 1) = SensorID Then
+                ' The tank's height in the shown units: 0.3048 m a foot, 3.2808 feet a metre.
+                Dim height As Single = panelHeight(n - 1)
+                If SIUNITS = 1 And panelUnits(n - 1) = 0 Then height = height * 0.3048
+                If SIUNITS = 0 And panelUnits(n - 1) = 1 Then height = height * 3.2808
+                Dim unit As String = If(SIUNITS = 1, " m", " feet")
+                panelLabels(n - 1)("Level %").Text = "Level % " & String.Format("{0:0.0}", level)
+                panelLabels(n - 1)("Level").Text = "Level " & String.Format("{0:0.00}", height * level / 100) & unit
+                panelLabels(n - 1)("Space").Text = "Space " & String.Format("{0:0.00}", height * (100 - level) / 100) & unit
+                Panel(n).Controls.OfType(Of CutawayControl)().First().Level = level
+            End If
+        Next
+    End Sub
+
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+        If ListBox1.SelectedIndex < 0 Then
+            MsgBox("Select the tank to delete in the list")
+            Exit Sub
+        End If
+        ' The tank's file goes, and with it every index line that names the tank.
+        Dim name As String = TankName(ListBox1.SelectedItem)
+        Dim lines As String() = IO.File.ReadAllLines(DataPath("TNK_IDX.TXT"))
+        IO.File.WriteAllLines(DataPath("TNK_IDX.TXT"), lines.Where(Function(l) TankName(l) <> name).ToArray())
+        If IO.File.Exists(DataPath(name & ".txt")) Then IO.File.Delete(DataPath(name & ".txt"))
+        ListTanks()
+    End Sub
+
+    ''' <summary>
+    ''' Opens the tank in custom mode in the first tank window that is not open and whose own file
+    ''' has as many lines as the tank's, as the windows read different layouts.
+    ''' </summary>
+    Private Sub ListBox1_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListBox1.DoubleClick
+        If ListBox1.SelectedIndex < 0 Then Exit Sub
+        Dim name As String = TankName(ListBox1.SelectedItem)
+        Dim count As Integer = IO.File.ReadAllLines(DataPath(name & ".txt")).Length
+        Dim opened() As Integer = {TANK1_FL, TANK2_FL, TANK3_FL, TANK4_FL, TANK5_FL, TANK6_FL, TANK7_FL, TANK8_FL}
+        For n As Integer = 1 To 8
+            If opened(n - 1) = 0 AndAlso IO.File.ReadAllLines(DataPath("TANK_" & n & ".txt")).Length = count Then
+                TNAME1 = name
+                CUSTOM = n
+                Dim w As Form = CType(CallByName(My.Forms, "TANK_" & n, CallType.Get), Form)
+                w.Visible = True
+                w.WindowState = FormWindowState.Normal
+                Exit Sub
+            End If
+        Next
+        MsgBox("Close a tank window to open " & name)
+    End Sub
+
+    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+        If SIUNITS = 1 Then
+            SIUNITS = 0
+        Else
+            SIUNITS = 1
+        End If
+    End Sub
 End Class

@@ -26,6 +26,7 @@ Partial Class Form1
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(Form1))
         Me.MenuStrip1 = New System.Windows.Forms.MenuStrip()
         Me.TANKSmenu = New System.Windows.Forms.ToolStripMenuItem()
+        Me.CUSTOMmenu = New System.Windows.Forms.ToolStripMenuItem()
         Me.ECHOmenu = New System.Windows.Forms.ToolStripMenuItem()
         Me.CALIBmenu = New System.Windows.Forms.ToolStripMenuItem()
         Me.MINImenu = New System.Windows.Forms.ToolStripMenuItem()
@@ -46,7 +47,7 @@ Partial Class Form1
         '
         'MenuStrip1
         '
-        Me.MenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.TANKSmenu, Me.ECHOmenu, Me.CALIBmenu, Me.MINImenu, Me.STATUSmenu, Me.VIEWmenu, Me.proflog})
+        Me.MenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.TANKSmenu, Me.CUSTOMmenu, Me.ECHOmenu, Me.CALIBmenu, Me.MINImenu, Me.STATUSmenu, Me.VIEWmenu, Me.proflog})
         Me.MenuStrip1.Location = New System.Drawing.Point(0, 0)
         Me.MenuStrip1.Name = "MenuStrip1"
         Me.MenuStrip1.Size = New System.Drawing.Size(784, 24)
@@ -57,6 +58,11 @@ Partial Class Form1
         '
         Me.TANKSmenu.Name = "TANKSmenu"
         Me.TANKSmenu.Text = "TANKS"
+        '
+        'CUSTOMmenu
+        '
+        Me.CUSTOMmenu.Name = "CUSTOMmenu"
+        Me.CUSTOMmenu.Text = "CUSTOM TANKS"
         '
         'ECHOmenu
         '
@@ -168,6 +174,7 @@ Partial Class Form1
     End Sub
     Friend WithEvents MenuStrip1 As System.Windows.Forms.MenuStrip
     Friend WithEvents TANKSmenu As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CUSTOMmenu As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ECHOmenu As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents CALIBmenu As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents MINImenu As System.Windows.Forms.ToolStripMenuItem

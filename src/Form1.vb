@@ -9,6 +9,11 @@ Public Class Form1
         tanks.Activate()
     End Sub
 
+    Private Sub CUSTOMmenu_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CUSTOMmenu.Click
+        CUSTOM_TANKS.Show()
+        CUSTOM_TANKS.Activate()
+    End Sub
+
     Private Sub ECHOmenu_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ECHOmenu.Click
         ' Form3_FormClosing undoes this.
         EchoProfile = 0

@@ -6,6 +6,7 @@ Public Class MainWindowTests
                    Forms.Form1.Show()
                    Ui.Pump(100)
                    Dim windows As New Dictionary(Of ToolStripMenuItem, Form) From {
+                       {Forms.Form1.TANKSmenu, Forms.tanks}, {Forms.Form1.CUSTOMmenu, Forms.CUSTOM_TANKS},
                        {Forms.Form1.ECHOmenu, Forms.Form3}, {Forms.Form1.CALIBmenu, Forms.Calibration_Data},
                        {Forms.Form1.MINIprobe, Forms.MINI_MAIN}, {Forms.Form1.MINIcalib, Forms.calib_mini},
                        {Forms.Form1.STATUSmenu, Forms.SensorStatusForm}, {Forms.Form1.DIAGmenu, Forms.diagnostic_form},

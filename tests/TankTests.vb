@@ -4,12 +4,20 @@ Imports SymbolFactoryDotNet
 Public Class TankTests
 
     ''' <summary>Opens TANK_n as a double click on its picture in the tanks window does.</summary>
-    Private Shared Function OpenFromTanksWindow(ByVal n As Integer) As Form
+    Friend Shared Function OpenFromTanksWindow(ByVal n As Integer) As Form
         Forms.tanks.Show()
         Ui.Raise(Ui.Find(Of StandardControl)(Forms.tanks, "StandardControl" & n), "OnDoubleClick", EventArgs.Empty)
         Ui.Pump(30)
         Return Ui.Window("TANK_" & n)
     End Function
+
+    ''' <summary>Saves TANK_n's definition under a new name from its edit box.</summary>
+    Friend Shared Sub SaveAs(ByVal n As Integer, ByVal name As String)
+        Dim w As Form = OpenFromTanksWindow(n)
+        Ui.Find(Of Button)(w, "Button1").PerformClick()
+        Ui.Find(Of TextBox)(w, "T_NAME").Text = name
+        Ui.Answering(Sub() Ui.Find(Of Button)(w, "Button2").PerformClick())
+    End Sub
 
     <Fact>
     Public Sub EachTankOpensShowsItsFileAndSavesANewTank()
