@@ -39,10 +39,14 @@ Partial Class Form1
         Me.TEMPmenu = New System.Windows.Forms.ToolStripMenuItem()
         Me.proflog = New System.Windows.Forms.ToolStripMenuItem()
         Me.Label11 = New System.Windows.Forms.Label()
+        Me.Label1 = New System.Windows.Forms.Label()
+        Me.SensorSelect = New System.Windows.Forms.NumericUpDown()
+        Me.Timer1 = New System.Windows.Forms.Timer(Me.components)
         Me.MSChart2 = New AxMSChart20Lib.AxMSChart()
         Me.ReSize1 = New LarcomAndYoung.Windows.Forms.ReSize(Me.components)
         Me.MenuStrip1.SuspendLayout()
         CType(Me.MSChart2, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.SensorSelect, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
         'MenuStrip1
@@ -128,11 +132,33 @@ Partial Class Form1
         'Label11
         '
         Me.Label11.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.Label11.Location = New System.Drawing.Point(12, 40)
+        Me.Label11.Location = New System.Drawing.Point(232, 40)
         Me.Label11.Name = "Label11"
         Me.Label11.Size = New System.Drawing.Size(560, 30)
         Me.Label11.TabIndex = 1
         Me.Label11.Text = "no sensor selected"
+        '
+        'Label1
+        '
+        Me.Label1.AutoSize = True
+        Me.Label1.Location = New System.Drawing.Point(12, 46)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Size = New System.Drawing.Size(62, 13)
+        Me.Label1.TabIndex = 3
+        Me.Label1.Text = "SENSOR ID"
+        '
+        'SensorSelect
+        '
+        Me.SensorSelect.Location = New System.Drawing.Point(90, 44)
+        Me.SensorSelect.Maximum = New Decimal(New Integer() {255, 0, 0, 0})
+        Me.SensorSelect.Name = "SensorSelect"
+        Me.SensorSelect.Size = New System.Drawing.Size(60, 20)
+        Me.SensorSelect.TabIndex = 4
+        Me.SensorSelect.Value = New Decimal(New Integer() {1, 0, 0, 0})
+        '
+        'Timer1
+        '
+        Me.Timer1.Interval = 500
         '
         'MSChart2
         '
@@ -158,6 +184,8 @@ Partial Class Form1
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(784, 452)
+        Me.Controls.Add(Me.SensorSelect)
+        Me.Controls.Add(Me.Label1)
         Me.Controls.Add(Me.MSChart2)
         Me.Controls.Add(Me.Label11)
         Me.Controls.Add(Me.MenuStrip1)
@@ -168,6 +196,7 @@ Partial Class Form1
         Me.MenuStrip1.ResumeLayout(False)
         Me.MenuStrip1.PerformLayout()
         CType(Me.MSChart2, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.SensorSelect, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)
         Me.PerformLayout()
 
@@ -187,6 +216,9 @@ Partial Class Form1
     Friend WithEvents TEMPmenu As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents proflog As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents SensorSelect As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Timer1 As System.Windows.Forms.Timer
     Friend WithEvents MSChart2 As AxMSChart20Lib.AxMSChart
     Friend WithEvents ReSize1 As LarcomAndYoung.Windows.Forms.ReSize
 End Class

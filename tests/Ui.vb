@@ -47,12 +47,20 @@ Friend Module Ui
                              For i As Integer = 0 To moduleFields.Length - 1
                                  moduleFields(i).SetValue(Nothing, Copy(startValues(i)))
                              Next
+                             ' No probe answers until the test writes one.
+                             ProbeFolder = IO.Path.Combine(IO.Path.GetTempPath(), "probes-" & Guid.NewGuid().ToString("N"))
+                             IO.Directory.CreateDirectory(ProbeFolder)
+                             Environment.SetEnvironmentVariable("PROBE_LINE", ProbeFolder)
                              body()
                          Catch ex As Exception
                              failure = ExceptionDispatchInfo.Capture(ex)
                          Finally
                              For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
                                  f.Close()
+                             Next
+                             ' The default instances that were made but never shown go too.
+                             For Each p As Reflection.PropertyInfo In GetType(PROBE_GATEWAY.My.MyProject.MyForms).GetProperties()
+                                 p.SetValue(Forms, Nothing)
                              Next
                              Application.DoEvents()
                              done.Set()
@@ -62,6 +70,31 @@ Friend Module Ui
         End Using
         If failure IsNot Nothing Then failure.Throw()
     End Sub
+
+    ''' <summary>The folder of the probe stand-in for the running test.</summary>
+    Public ProbeFolder As String
+
+    ''' <summary>Writes probe id's record, NAME=VALUE lines.</summary>
+    Public Sub Probe(ByVal id As Integer, ByVal ParamArray record() As String)
+        IO.File.WriteAllLines(IO.Path.Combine(ProbeFolder, "SENSOR_" & id & ".txt"), record)
+    End Sub
+
+    ''' <summary>The commands the probes were sent, a line each.</summary>
+    Public Function Commands() As String()
+        Dim log As String = IO.Path.Combine(ProbeFolder, "COMMANDS.LOG")
+        If Not IO.File.Exists(log) Then Return {}
+        Return IO.File.ReadAllLines(log).Select(Function(l) l.Substring(l.IndexOf("ID="))).ToArray()
+    End Function
+
+    ''' <summary>Shows the main window with its data link ticking fast, reading sensor id.</summary>
+    Public Function Link(ByVal id As Integer) As PROBE_GATEWAY.Form1
+        Dim w As PROBE_GATEWAY.Form1 = Forms.Form1
+        w.Timer1.Interval = 20
+        w.Show()
+        w.SensorSelect.Value = id
+        Pump(80)
+        Return w
+    End Function
 
     ''' <summary>Lets the window messages and timers run for the given time.</summary>
     Public Sub Pump(ByVal milliseconds As Integer)
