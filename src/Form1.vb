@@ -29,11 +29,27 @@ Public Class Form1
         logprof = If(proflog.Checked, 1, 0)
     End Sub
 
+    ''' <summary>Writes an echo profile into a chart's rows; the rows past its end are blank.</summary>
+    Private Sub ShowProfile(ByVal chart As AxMSChart20Lib.AxMSChart, ByVal profile() As String)
+        For i As Integer = 1 To chart.RowCount
+            chart.Row = i
+            chart.Data = If(i <= profile.Length, profile(i - 1).Trim(), "")
+        Next
+    End Sub
+
     ''' <summary>
     ''' The data link: reads the selected probe's record into the shared module and hands on the
     ''' commands that the windows queued for it.
     ''' </summary>
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
+        ' The sensor status scan: "Update All" asks each sensor ID from Soffset on.
+        If AllSensorsStatus = 1 Then
+            For i As Integer = 0 To 53
+                SensorStatusForm.SENS_ID(i).Text = Soffset + i
+                SensorStatusForm.SENS_ST(i).Text = If(probes.Read(Soffset + i) Is Nothing, "DOWN", "UP")
+            Next
+        End If
+
         Dim record As Dictionary(Of String, String) = probes.Read(SelSID0)
         If record Is Nothing Then
             ' The values of the last reading stay.
@@ -53,6 +69,25 @@ Public Class Form1
         UploadFlag = 0
         If logprof = 1 Then
             IO.File.AppendAllText(DataPath("PROFILE_LOG.TXT"), DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss") & "  ID=" & SensorID & "  LEVEL=" & MSChart2.Data & Environment.NewLine)
+        End If
+
+        ' The windows that show the record: the echo profile (unless frozen), the echo chart, the
+        ' error diagnostic and the temperature graph.
+        Dim profile() As String = Nothing
+        If record.ContainsKey("PROFILE") Then profile = record("PROFILE").Split(","c)
+        If profile IsNot Nothing AndAlso form3fl = 1 AndAlso FreezeProfile = 0 Then ShowProfile(Form3.MSChart1, profile)
+        If profile IsNot Nothing AndAlso echo_form.Visible Then
+            echo_form.MSChart4.RowCount = profile.Length
+            ShowProfile(echo_form.MSChart4, profile)
+        End If
+        If diagnostic_form.Visible AndAlso record.ContainsKey("ERRORS") Then diagnostic_form.ShowErrors(CInt(record("ERRORS")))
+        If temp_form.Visible Then
+            With temp_form.MSChart3
+                .RowCount = .RowCount + 1
+                .Row = .RowCount
+                .RowLabel = DateTime.Now.ToString("HH:mm:ss")
+                .Data = REFtemp.ToString()
+            End With
         End If
 
         If setpointFlag = 1 Then

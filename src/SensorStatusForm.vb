@@ -17,6 +17,10 @@ Public Class SensorStatusForm
     End Sub
 
     Private Sub SensorStatusForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        For i As Integer = 0 To 53
+            SENS_ID(i) = CType(Controls.Find("SID_" & i, True)(0), Label)
+            SENS_ST(i) = CType(Controls.Find("ST_" & i, True)(0), Label)
+        Next
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
