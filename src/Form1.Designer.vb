@@ -54,7 +54,7 @@ Partial Class Form1
         Me.MenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.TANKSmenu, Me.CUSTOMmenu, Me.ECHOmenu, Me.CALIBmenu, Me.MINImenu, Me.STATUSmenu, Me.VIEWmenu, Me.proflog})
         Me.MenuStrip1.Location = New System.Drawing.Point(0, 0)
         Me.MenuStrip1.Name = "MenuStrip1"
-        Me.MenuStrip1.Size = New System.Drawing.Size(784, 24)
+        Me.MenuStrip1.Size = New System.Drawing.Size(1000, 24)
         Me.MenuStrip1.TabIndex = 0
         Me.MenuStrip1.Text = "MenuStrip1"
         '
@@ -166,7 +166,7 @@ Partial Class Form1
         Me.MSChart2.Location = New System.Drawing.Point(12, 80)
         Me.MSChart2.Name = "MSChart2"
         Me.MSChart2.OcxState = CType(resources.GetObject("MSChart2.OcxState"), System.Windows.Forms.AxHost.State)
-        Me.MSChart2.Size = New System.Drawing.Size(760, 360)
+        Me.MSChart2.Size = New System.Drawing.Size(976, 440)
         Me.MSChart2.TabIndex = 2
         '
         'ReSize1
@@ -175,15 +175,15 @@ Partial Class Form1
         Me.ReSize1.AutoCenterFormOnLoad = False
         Me.ReSize1.Enabled = True
         Me.ReSize1.HostContainer = Me
-        Me.ReSize1.InitialHostContainerHeight = 452.0R
-        Me.ReSize1.InitialHostContainerWidth = 784.0R
+        Me.ReSize1.InitialHostContainerHeight = 532.0R
+        Me.ReSize1.InitialHostContainerWidth = 1000.0R
         Me.ReSize1.Tag = Nothing
         '
         'Form1
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(784, 452)
+        Me.ClientSize = New System.Drawing.Size(1000, 532)
         Me.Controls.Add(Me.SensorSelect)
         Me.Controls.Add(Me.Label1)
         Me.Controls.Add(Me.MSChart2)

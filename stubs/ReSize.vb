@@ -30,14 +30,34 @@ Namespace LarcomAndYoung.Windows.Forms
                 Return _host
             End Get
             Set(ByVal value As Control)
-                If _host IsNot Nothing Then RemoveHandler _host.Resize, AddressOf HostResized
+                If _host IsNot Nothing Then
+                    RemoveHandler _host.Resize, AddressOf HostResized
+                    RemoveHandler _host.ControlAdded, AddressOf HostControlAdded
+                End If
                 _host = value
-                If _host IsNot Nothing Then AddHandler _host.Resize, AddressOf HostResized
+                If _host IsNot Nothing Then
+                    AddHandler _host.Resize, AddressOf HostResized
+                    AddHandler _host.ControlAdded, AddressOf HostControlAdded
+                End If
             End Set
         End Property
 
+        ' The designer adds each control where it was designed, before the form scales itself to
+        ' its font.
+        Private Sub HostControlAdded(ByVal sender As Object, ByVal e As ControlEventArgs)
+            Record(e.Control)
+        End Sub
+
+        Private Sub Record(ByVal c As Control)
+            If Not designed.ContainsKey(c) Then designed(c) = c.Bounds
+            For Each child As Control In c.Controls
+                Record(child)
+            Next
+        End Sub
+
         Private Sub HostResized(ByVal sender As Object, ByVal e As EventArgs)
-            If Not Enabled OrElse InitialHostContainerWidth <= 0 OrElse InitialHostContainerHeight <= 0 Then Exit Sub
+            ' Before the window is made, the form is still scaling itself to its font.
+            If Not Enabled OrElse Not _host.IsHandleCreated OrElse InitialHostContainerWidth <= 0 OrElse InitialHostContainerHeight <= 0 Then Exit Sub
             If _host.ClientSize.Width <= 0 OrElse _host.ClientSize.Height <= 0 Then Exit Sub
             Dim oldX As Double = scaleX, oldY As Double = scaleY
             scaleX = _host.ClientSize.Width / InitialHostContainerWidth
@@ -47,12 +67,10 @@ Namespace LarcomAndYoung.Windows.Forms
 
         Private Sub Scale(ByVal controls As Control.ControlCollection, ByVal oldX As Double, ByVal oldY As Double)
             For Each c As Control In controls
-                ' A new control stands where it was designed; one that the program has moved since
-                ' is taken where it stands now, at the scale in force before this resize.
+                ' A control that came later, or that the program has moved since, is taken where
+                ' it stands now, at the scale in force before this resize.
                 Dim last As Rectangle
-                If Not given.TryGetValue(c, last) Then
-                    designed(c) = c.Bounds
-                ElseIf last <> c.Bounds Then
+                If Not designed.ContainsKey(c) OrElse (given.TryGetValue(c, last) AndAlso last <> c.Bounds) Then
                     designed(c) = New RectangleF(CSng(c.Left / oldX), CSng(c.Top / oldY), CSng(c.Width / oldX), CSng(c.Height / oldY))
                 End If
                 Dim d As RectangleF = designed(c)
