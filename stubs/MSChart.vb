@@ -7,9 +7,6 @@ Namespace MSChart20Lib
 
     Public Enum VtChAxisId
         VtChAxisIdX = 0
-        VtChAxisIdY = 1
-        VtChAxisIdY2 = 2
-        VtChAxisIdZ = 3
     End Enum
 
     ''' <summary>Where the category axis puts its labels and ticks, in rows.</summary>
