@@ -203,8 +203,8 @@ Public Class Calibration_Data
                 res2 = (ETCdist + 640) / 130.72
                 ' The integer division by 12 gives whole feet. The remainder after removing those
                 ' feet is the inches part.
-                INCH = res2 - (res2 \ 12) * 12
-                feet = res2 \ 12
+                INCH = res2 - (Int(res2) \ 12) * 12
+                feet = Int(res2) \ 12
                 ETD1.Text = String.Format("{0:0}", feet) & " feet " & String.Format("{0:0.0}", INCH) & " inches "
                 ' For example, FTCdist = 752 gives 1293 / 129.4, about 9.99, shown as "10.0
                 ' inches".
@@ -215,10 +215,10 @@ Public Class Calibration_Data
                 ' centimetres. For example, 14.99 inches is about 38.07 cm, shown as "0 m 38.1
                 ' cm".
                 res2 = res2 * 2.54
-                INCH = res2 - (res2 \ 100) * 100
-                feet = res2 \ 100
+                INCH = res2 - (Int(res2) \ 100) * 100
+                feet = Int(res2) \ 100
                 ETD1.Text = String.Format("{0:0}", feet) & " m " & String.Format("{0:0.0}", INCH) & " cm "
-                FTD1.Text = String.Format("{0:0.0}", ((FTCdist * 2.54 + 541) / 129.4)) & " cm"
+                FTD1.Text = String.Format("{0:0.0}", ((FTCdist + 541) / 129.4) * 2.54) & " cm"
             End If
         End If
     End Sub

@@ -266,11 +266,10 @@ Public Class Form3
 
             End Select
 
-            ' Before \ divides, VB rounds both operands to whole numbers, so feet comes from the
-            ' rounded value and inches is what is left of the unrounded one. For example, 29.7
-            ' becomes 30 \ 12 = 2 feet and 29.7 - 24 = 5.7 inches.
-            inches = fcopyy - ((fcopyy \ 12) * 12)
-            feet = fcopyy \ 12
+            ' Feet are the whole inches divided by 12, and inches what is left. For example, 35.7
+            ' gives 35 \ 12 = 2 feet and 35.7 - 24 = 11.7 inches.
+            inches = fcopyy - ((Int(fcopyy) \ 12) * 12)
+            feet = Int(fcopyy) \ 12
             ' FEETO is given the same value just before savmetr is formatted. Keep this order so
             ' the metre figure belongs to the feet and inches on the same label.
             FEETO(fcopyy)
@@ -282,13 +281,13 @@ Public Class Form3
                 feetd = 0
                 feetdm = 0
             End If
-            inches = feetd - ((feetd \ 12) * 12)
-            feet = feetd \ 12
+            inches = feetd - ((Int(feetd) \ 12) * 12)
+            feet = Int(feetd) \ 12
 
             FEETO(feetd)
             Label2.Text = "WindowOutMin: " & Format(feet, "0") & " feet " & Format(inches, "0.0") & " inches   " & Format((savmetr), "0.000") & " m "
-            inches = feetdm - ((feetdm \ 12) * 12)
-            feet = feetdm \ 12
+            inches = feetdm - ((Int(feetdm) \ 12) * 12)
+            feet = Int(feetdm) \ 12
             FEETO(feetdm)
             Label3.Text = "WindowOutMax: " & Format(feet, "0") & " feet " & Format(inches, "0.0") & " inches   " & Format((savmetr), "0.000") & " m "
         Else
@@ -309,8 +308,8 @@ Public Class Form3
                     feetd = Math.Abs((WindowOutTimer - rb) / (ra))
 
                     feetdm = Math.Abs((WindowOutTimerM - rb) / (ra))
-                    inches = fcopyy - ((fcopyy \ 12) * 12)
-                    feet = fcopyy \ 12
+                    inches = fcopyy - ((Int(fcopyy) \ 12) * 12)
+                    feet = Int(fcopyy) \ 12
                     FEETO(fcopyy)
                     Label1.Text = "distance to selected point = " & Format(feet, "0") & " feet " & Format(inches, "0.0") & " inches   " & Format((savmetr), "0.000") & " m "
 
@@ -320,12 +319,12 @@ Public Class Form3
                         feetdm = 0
                     End If
 
-                    inches = feetd - ((feetd \ 12) * 12)
-                    feet = feetd \ 12
+                    inches = feetd - ((Int(feetd) \ 12) * 12)
+                    feet = Int(feetd) \ 12
                     FEETO(feetd)
                     Label2.Text = "WindowOutMin: " & Format(feet, "0") & " feet " & Format(inches, "0.0") & " inches   " & Format((savmetr), "0.000") & " m "
-                    inches = feetdm - ((feetdm \ 12) * 12)
-                    feet = feetdm \ 12
+                    inches = feetdm - ((Int(feetdm) \ 12) * 12)
+                    feet = Int(feetdm) \ 12
                     FEETO(feetdm)
                     Label3.Text = "WindowOutMax: " & Format(feet, "0") & " feet " & Format(inches, "0.0") & " inches   " & Format((savmetr), "0.000") & " m "
 
@@ -336,8 +335,8 @@ Public Class Form3
                     feetd = Math.Abs((WindowOutTimer - r1b) / (r1a))
 
                     feetdm = Math.Abs((WindowOutTimerM - r1b) / (r1a))
-                    inches = fcopyy - ((fcopyy \ 12) * 12)
-                    feet = fcopyy \ 12
+                    inches = fcopyy - ((Int(fcopyy) \ 12) * 12)
+                    feet = Int(fcopyy) \ 12
                     FEETO(fcopyy)
                     Label1.Text = "distance to selected point = " & Format(feet, "0") & " feet " & Format(inches, "0.0") & " inches   " & Format((savmetr), "0.000") & " m "
 
@@ -347,12 +346,12 @@ Public Class Form3
                         feetdm = 0
                     End If
 
-                    inches = feetd - ((feetd \ 12) * 12)
-                    feet = feetd \ 12
+                    inches = feetd - ((Int(feetd) \ 12) * 12)
+                    feet = Int(feetd) \ 12
                     FEETO(feetd)
                     Label2.Text = "WindowOutMin: " & Format(feet, "0") & " feet " & Format(inches, "0.0") & " inches   " & Format((savmetr), "0.000") & " m "
-                    inches = feetdm - ((feetdm \ 12) * 12)
-                    feet = feetdm \ 12
+                    inches = feetdm - ((Int(feetdm) \ 12) * 12)
+                    feet = Int(feetdm) \ 12
                     FEETO(feetdm)
                     Label3.Text = "WindowOutMax: " & Format(feet, "0") & " feet " & Format(inches, "0.0") & " inches   " & Format((savmetr), "0.000") & " m "
                 ElseIf (markerD <= switchP0) And (r0a <> 0) Then
@@ -362,8 +361,8 @@ Public Class Form3
                     feetd = Math.Abs((WindowOutTimer - r0b) / (r0a))
 
                     feetdm = Math.Abs((WindowOutTimerM - r0b) / (r0a))
-                    inches = fcopyy - ((fcopyy \ 12) * 12)
-                    feet = fcopyy \ 12
+                    inches = fcopyy - ((Int(fcopyy) \ 12) * 12)
+                    feet = Int(fcopyy) \ 12
                     FEETO(fcopyy)
                     Label1.Text = "distance to selected point = " & Format(feet, "0") & " feet " & Format(inches, "0.0") & " inches   " & Format((savmetr), "0.000") & " m "
 
@@ -373,12 +372,12 @@ Public Class Form3
                         feetdm = 0
                     End If
 
-                    inches = feetd - ((feetd \ 12) * 12)
-                    feet = feetd \ 12
+                    inches = feetd - ((Int(feetd) \ 12) * 12)
+                    feet = Int(feetd) \ 12
                     FEETO(feetd)
                     Label2.Text = "WindowOutMin: " & Format(feet, "0") & " feet " & Format(inches, "0.0") & " inches   " & Format((savmetr), "0.000") & " m "
-                    inches = feetdm - ((feetdm \ 12) * 12)
-                    feet = feetdm \ 12
+                    inches = feetdm - ((Int(feetdm) \ 12) * 12)
+                    feet = Int(feetdm) \ 12
                     FEETO(feetdm)
                     Label3.Text = "WindowOutMax: " & Format(feet, "0") & " feet " & Format(inches, "0.0") & " inches   " & Format((savmetr), "0.000") & " m "
                 End If
@@ -392,8 +391,8 @@ Public Class Form3
                     feetd = Math.Abs((WindowOutTimer - rb) / (ra))
 
                     feetdm = Math.Abs((WindowOutTimerM - rb) / (ra))
-                    inches = fcopyy - ((fcopyy \ 12) * 12)
-                    feet = fcopyy \ 12
+                    inches = fcopyy - ((Int(fcopyy) \ 12) * 12)
+                    feet = Int(fcopyy) \ 12
                     FEETO(fcopyy)
                     Label1.Text = "distance to selected point = " & Format(feet, "0") & " feet " & Format(inches, "0.0") & " inches   " & Format((savmetr), "0.000") & " m "
 
@@ -403,26 +402,24 @@ Public Class Form3
                         feetdm = 0
                     End If
 
-                    inches = feetd - ((feetd \ 12) * 12)
-                    feet = feetd \ 12
+                    inches = feetd - ((Int(feetd) \ 12) * 12)
+                    feet = Int(feetd) \ 12
                     FEETO(feetd)
                     Label2.Text = "WindowOutMin: " & Format(feet, "0") & " feet " & Format(inches, "0.0") & " inches   " & Format((savmetr), "0.000") & " m "
-                    inches = feetdm - ((feetdm \ 12) * 12)
-                    feet = feetdm \ 12
+                    inches = feetdm - ((Int(feetdm) \ 12) * 12)
+                    feet = Int(feetdm) \ 12
                     FEETO(feetdm)
                     Label3.Text = "WindowOutMax: " & Format(feet, "0") & " feet " & Format(inches, "0.0") & " inches   " & Format((savmetr), "0.000") & " m "
 
                 ElseIf (markerD <= switchP) And (r0a <> 0) Then
                     fcopyy = Math.Abs((markerD - r0b) / (r0a))
 
-                    ' In this branch the marker uses r0b/r0a, but both limits are converted with
-                    ' rb/ra.
-                    feetd = Math.Abs((WindowOutTimer - rb) / (ra))
+                    feetd = Math.Abs((WindowOutTimer - r0b) / (r0a))
 
-                    feetdm = Math.Abs((WindowOutTimerM - rb) / (ra))
+                    feetdm = Math.Abs((WindowOutTimerM - r0b) / (r0a))
                     inches = fcopyy
-                    inches = fcopyy - ((fcopyy \ 12) * 12)
-                    feet = fcopyy \ 12
+                    inches = fcopyy - ((Int(fcopyy) \ 12) * 12)
+                    feet = Int(fcopyy) \ 12
                     FEETO(fcopyy)
                     Label1.Text = "distance to selected point = " & Format(feet, "0") & " feet " & Format(inches, "0.0") & " inches   " & Format((savmetr), "0.000") & " m "
 
@@ -432,12 +429,12 @@ Public Class Form3
                         feetdm = 0
                     End If
 
-                    inches = feetd - ((feetd \ 12) * 12)
-                    feet = feetd \ 12
+                    inches = feetd - ((Int(feetd) \ 12) * 12)
+                    feet = Int(feetd) \ 12
                     FEETO(feetd)
                     Label2.Text = "WindowOutMin: " & Format(feet, "0") & " feet " & Format(inches, "0.0") & " inches   " & Format((savmetr), "0.000") & " m "
-                    inches = feetdm - ((feetdm \ 12) * 12)
-                    feet = feetdm \ 12
+                    inches = feetdm - ((Int(feetdm) \ 12) * 12)
+                    feet = Int(feetdm) \ 12
                     FEETO(feetdm)
                     Label3.Text = "WindowOutMax: " & Format(feet, "0") & " feet " & Format(inches, "0.0") & " inches   " & Format((savmetr), "0.000") & " m "
                 End If
@@ -512,6 +509,9 @@ Public Class Form3
         ' The file name is fixed, so each save replaces the last one. The um_PROBE folder under
         ' locpath must already exist.
         m_memImage.Save(locpath & "\um_PROBE\PROBE_profile.bmp")
+        s1.Dispose()
+        MyGraphics.Dispose()
+        m_memImage.Dispose()
 
     End Sub
 

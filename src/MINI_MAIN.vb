@@ -12,13 +12,13 @@ Public Class MINI_MAIN
         ' in turn.
         ff = Dir("C:\Program Files\Accessories\wordpad.exe")
         If ff <> "" Then
-            MyFil = Dir(locpath & "\UM_PROBE\GatewayPC_NET\PROBE_HELP.LST")
+            MyFil = """" & locpath & "\UM_PROBE\GatewayPC_NET\PROBE_HELP.LST"""
             proc = Process.Start("C:\Program Files\Accessories\wordpad.exe", MyFil)
         Else
 
             ff = Dir("C:\Program Files\windows nt\Accessories\wordpad.exe")
             If ff <> "" Then
-                MyFil = Dir(locpath & "\UM_PROBE\GatewayPC_NET\PROBE_HELP.LST")
+                MyFil = """" & locpath & "\UM_PROBE\GatewayPC_NET\PROBE_HELP.LST"""
                 proc = Process.Start("C:\Program Files\windows nt\Accessories\wordpad.exe ", MyFil)
             ElseIf ff = "" Then
                 MsgBox("Error to find Wordpad, use WORDPAD to open  C:\LEVEL\UM_PROBE\GatewayPC_NET\PROBE_HELP.LST")
@@ -75,7 +75,7 @@ Public Class MINI_MAIN
             DiamFlag = 0
             ff = InputBox("", "Enter loss of echo time in range 1 to 4 (minutes)")
             If ff = "" Then Exit Sub
-            If ff >= 1 And ff <= 4 Then
+            If IsNumeric(ff) AndAlso (ff >= 1 And ff <= 4) Then
                 ' Minutes are scaled by 50 before queueing; for example, 4 minutes gives 200.
                 ff = ff * 50
                 PICbuf(1) = ff
@@ -137,7 +137,7 @@ Public Class MINI_MAIN
                 DiamFlag = 0
                 fb = InputBox("", "Enter damping factor in range 2 to 255 sec")
                 If fb <> "" Then
-                    If fb >= 2 And fb <= 255 Then
+                    If IsNumeric(fb) AndAlso (fb >= 2 And fb <= 255) Then
                         PICbuf(1) = fb
                         PICbuf(2) = 0
                         AverageFlag = 1
@@ -149,7 +149,7 @@ Public Class MINI_MAIN
                 Dim ff As Object
                 ff = InputBox("", "Enter damping time in range 2 to 200 (1~3sec)")
                 If ff <> "" Then
-                    If ff > 0 And ff <= 200 Then
+                    If IsNumeric(ff) AndAlso (ff > 0 And ff <= 200) Then
                         ' Hex of the value is split into its last two digits (low byte) and any
                         ' digits before them (high byte); for example, 150 gives "96", so FAClow
                         ' is 150 and FAChigh is 0.
@@ -193,7 +193,7 @@ Public Class MINI_MAIN
             ' InputBox returns an empty string on Cancel, so the command ends without queueing
             ' anything.
             If ff = "" Then Exit Sub
-            If ff >= 1 And ff <= 100 Then
+            If IsNumeric(ff) AndAlso (ff >= 1 And ff <= 100) Then
                 ' The percentage goes in PICbuf(1) and PICbuf(2) is cleared before setpointFlag
                 ' queues the send.
                 PICbuf(1) = ff

@@ -76,4 +76,18 @@ Public Module Module1
         End If
         Return 1
     End Function
+
+    ''' <summary>
+    ''' Returns 1 when each field that a tank file holds as a number (ID, unit flag, sizes,
+    ''' density) is a number. Otherwise it tells the user and returns 0.
+    ''' </summary>
+    Public Function CheckTank_numbers(ByVal ParamArray fields() As String) As Integer
+        For Each f As String In fields
+            If Not IsNumeric(f) Then
+                MsgBox("The tank ID, units, sizes and density must be numbers")
+                Return 0
+            End If
+        Next
+        Return 1
+    End Function
 End Module

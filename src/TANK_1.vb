@@ -291,12 +291,12 @@ Public Class TANK_1
                     '********************************************************************
             End Select
 
-            ' This splits inches into feet and inches. CLng rounds to the nearest value, so 40.3
-            ' gives feet = 40 \ 12 = 3 and inch = 40.3 - 36 = 4.3, shown as "3 feet 4.3 inches".
+            ' This splits inches into feet and inches. Int keeps the whole inches, so 40.3 gives
+            ' feet = 40 \ 12 = 3 and inch = 40.3 - 36 = 4.3, shown as "3 feet 4.3 inches".
             If SIUNITS = 0 Then
                 If ETCdistunit > 0 Then
-                    inch = ETCdistunit - (CLng(ETCdistunit) \ 12) * 12
-                    feet = CLng(ETCdistunit) \ 12
+                    inch = ETCdistunit - (Int(ETCdistunit) \ 12) * 12
+                    feet = Int(ETCdistunit) \ 12
 
                     If -0.9 > inch Then
                         inch = 12 - Math.Abs(inch)
@@ -316,8 +316,8 @@ Public Class TANK_1
                 metty = ETCdistunit / 12
 
                 If FTCdistunit > 0 Then
-                    inch = FTCdistunit - (CLng(FTCdistunit) \ 12) * 12
-                    feet = CLng(FTCdistunit) \ 12
+                    inch = FTCdistunit - (Int(FTCdistunit) \ 12) * 12
+                    feet = Int(FTCdistunit) \ 12
 
                     If -0.9 > inch Then
                         inch = 12 - Math.Abs(inch)
@@ -340,11 +340,10 @@ Public Class TANK_1
             Else
 
                 ' Inches * 2.54 gives centimetres, and the fraction is snapped down to a quarter.
-                ' For example, 40.3 in gives 102.362 cm, CInt gives 102, and ttr 0.362 becomes
-                ' 0.25, so the result is 102.25 cm = 1.0225 m. Because CInt rounds, ttr can be
-                ' negative, and a negative ttr matches no branch and is kept as it is.
+                ' For example, 40.3 in gives 102.362 cm, Int gives 102, and ttr 0.362 becomes
+                ' 0.25, so the result is 102.25 cm = 1.0225 m.
                 ETCdistunit = ETCdistunit * 2.54
-                temper = CInt(ETCdistunit)
+                temper = Int(ETCdistunit)
                 ttr = ETCdistunit - temper
 
                 If 0 <= ttr And ttr < 0.25 Then
@@ -366,7 +365,7 @@ Public Class TANK_1
 
 
                 FTCdistunit = FTCdistunit * 2.54
-                temper = CInt(FTCdistunit)
+                temper = Int(FTCdistunit)
                 ttr = FTCdistunit - temper
 
                 If 0 <= ttr And ttr < 0.25 Then
@@ -527,12 +526,12 @@ Public Class TANK_1
 
     End Sub
     ''' <summary>
-    ''' Nothing is written unless CheckTank_name returns 1.
+    ''' Nothing is written unless CheckTank_name and CheckTank_numbers return 1.
     ''' </summary>
     Private Sub Button2_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         Dim line As String()
         Dim ltank As Object
-        If CheckTank_name(T_NAME.Text) <> 1 Then
+        If CheckTank_name(T_NAME.Text) <> 1 OrElse CheckTank_numbers(T_ID.Text, T_U.Text, T_H.Text, T_D.Text, T_DENSITY.Text) <> 1 Then
 
             Exit Sub
 
@@ -559,7 +558,6 @@ Public Class TANK_1
 
             File.WriteAllLines(ltank, line)
 
-            ' A non-numeric ID throws here, after the tank file has already been written.
             tankid = CInt(line(1))
 
             ltank = locpath & "\um_PROBE\GatewayPC_NET\TNK_IDX.TXT"

@@ -275,11 +275,10 @@ Public Class TANK_2
                 If PROBE_GATEWAY.SIUNITS = 0 Then
                     'USA UNITS FEET/INCHES
                     If ETCD > 0 Then
-                        ' The \ operator rounds the Single to a whole number before dividing, so
-                        ' inch runs from -0.5 to 11.5. Example: 29.7 becomes 30 \ 12 = 2 feet,
-                        ' leaving 5.7 inches.
-                        inch = ETCD - (ETCD \ 12) * 12
-                        feet = ETCD \ 12
+                        ' Int keeps the whole inches, so inch runs from 0 to 12. Example: 29.7
+                        ' becomes 29 \ 12 = 2 feet, leaving 5.7 inches.
+                        inch = ETCD - (Int(ETCD) \ 12) * 12
+                        feet = Int(ETCD) \ 12
 
                         If inch < -0.9 Then
                             inch = 12 - Math.Abs(inch)
@@ -298,8 +297,8 @@ Public Class TANK_2
                     plast = ETCD / 12
                     '=============================================================================================
                     If FTCD > 0 Then
-                        inch = FTCD - (FTCD \ 12) * 12
-                        feet = FTCD \ 12
+                        inch = FTCD - (Int(FTCD) \ 12) * 12
+                        feet = Int(FTCD) \ 12
 
                         If inch < -0.9 Then
                             inch = 12 - Math.Abs(inch)
@@ -324,9 +323,8 @@ Public Class TANK_2
                     ETCD = ETCD * 2.54
 
 
-                    ' Integer assignment rounds to the nearest whole number, so tmp1 can be
-                    ' negative. A negative fraction passes through without snapping.
-                    ST1 = ETCD
+                    ' ST1 keeps the whole centimetres and tmp1 the fraction.
+                    ST1 = Int(ETCD)
                     tmp1 = ETCD - ST1
                     ' Non-negative fractions snap down to a quarter centimetre. Example: 10 in =
                     ' 25.4 cm, then 25 + 0.25 = 25.25 cm, shown as metres after /100.
@@ -349,7 +347,7 @@ Public Class TANK_2
                     '============================================================
                     FTCD = FTCD * 2.54
 
-                    ST1 = FTCD
+                    ST1 = Int(FTCD)
                     tmp2 = FTCD - ST1
                     If tmp2 >= 0 And tmp2 < 0.25 Then
                         tmp2 = 0
@@ -399,8 +397,8 @@ Public Class TANK_2
             If PROBE_GATEWAY.SIUNITS = 0 Then
                 ' Volume is the cylinder cross-section times the level above the T_FEET offset.
                 ' Example: diameter 10 ft, level 8 ft, offset 0 gives 3.14 * 25 * 8 = 628 ft³.
-                ' That is 4697.77 US gal, or 39187.2 lb at density 62.4. In both branches the
-                ' volume uses plast; the guards only decide whether the labels update.
+                ' That is 4697.77 US gal, or 39187.2 lb at density 62.4. Each branch uses the
+                ' larger of plast and srednia.
                 If plast >= srednia Then
                     If plast - PROBE_GATEWAY.T_FEET / 12 >= 0 Then
                         ' The formatted string converts back to Single, so volume keeps at most
@@ -411,7 +409,7 @@ Public Class TANK_2
                     End If
                 ElseIf plast < srednia Then
                     If srednia - PROBE_GATEWAY.T_FEET / 12 >= 0 Then
-                        volume = String.Format("{0:0.00000}", PI * ((srednica ^ 2) / 4) * (plast - PROBE_GATEWAY.T_FEET / 12))
+                        volume = String.Format("{0:0.00000}", PI * ((srednica ^ 2) / 4) * (srednia - PROBE_GATEWAY.T_FEET / 12))
                         VMETER.Text = String.Format("{0:0.00}", volume * 7.48052) & " US gal"
                         QMASS.Text = String.Format("{0:0.00}", volume * QM) & " pound"
                     End If
@@ -427,9 +425,9 @@ Public Class TANK_2
                     End If
 
                 ElseIf plast < srednia Then
-                    If srednia - PROBE_GATEWAY.T_METER / 12 >= 0 Then
+                    If srednia - PROBE_GATEWAY.T_METER >= 0 Then
 
-                        volume = String.Format("{0:0.00000}", PI * ((srednica ^ 2) / 4) * (plast - PROBE_GATEWAY.T_METER))
+                        volume = String.Format("{0:0.00000}", PI * ((srednica ^ 2) / 4) * (srednia - PROBE_GATEWAY.T_METER))
                         VMETER.Text = String.Format("{0:0.00}", volume * 1000) & " liter"
                         QMASS.Text = String.Format("{0:0.00}", volume * QM) & " kg"
                     End If
@@ -499,8 +497,8 @@ Public Class TANK_2
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         Dim str1 As String
-        ' Nothing is saved unless CheckTank_name returns 1.
-        If PROBE_GATEWAY.CheckTank_name(T_NAME.Text) <> 1 Then
+        ' Nothing is saved unless CheckTank_name and CheckTank_numbers return 1.
+        If PROBE_GATEWAY.CheckTank_name(T_NAME.Text) <> 1 OrElse PROBE_GATEWAY.CheckTank_numbers(T_ID.Text, T_U.Text, T_H.Text, T_D.Text, T_DENSITY.Text) <> 1 Then
             Exit Sub
         End If
 
@@ -522,8 +520,6 @@ Public Class TANK_2
 
             tmp = PROBE_GATEWAY.locpath & "\um_PROBE\GatewayPC_NET\" & T_NAME.Text & ".txt"
             System.IO.File.WriteAllLines(tmp, CType(strArrayLine, String()))
-            ' The file is written before this conversion, so a non-numeric ID leaves the record
-            ' saved and then throws.
             tankid = strArrayLine(1)
 
             tmp = PROBE_GATEWAY.locpath & "\um_PROBE\GatewayPC_NET\TNK_IDX.TXT"

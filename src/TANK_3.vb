@@ -160,10 +160,10 @@ Public Class TANK_3
 
             If SIUNITS = 0 Then
                 If MULdist > 0 Then
-                    ' MULdist is in inches. Whole feet come from the rounded value, so inch stays
-                    ' between -0.5 and 11.5. Example: 29.6 gives 2 feet 5.6 inches.
-                    inch = MULdist - Math.Round(MULdist) \ 12 * 12
-                    feet = Math.Round(MULdist) \ 12
+                    ' MULdist is in inches. Whole feet come from the whole inches, so inch stays
+                    ' between 0 and 12. Example: 29.6 gives 2 feet 5.6 inches.
+                    inch = MULdist - (Int(MULdist) \ 12) * 12
+                    feet = Int(MULdist) \ 12
                     If inch < (0 - 0.9) Then
                         inch = 12 - Math.Abs(inch)
                         If feet >= 1 Then
@@ -179,8 +179,8 @@ Public Class TANK_3
                 ' ETC and FTC_F are the same readings in feet, for the volume step below.
                 ETC = MULdist / 12
                 If FTC > 0 Then
-                    inch = FTC - Math.Round(FTC) \ 12 * 12
-                    feet = Math.Round(FTC) \ 12
+                    inch = FTC - (Int(FTC) \ 12) * 12
+                    feet = Int(FTC) \ 12
                     If inch < (0 - 0.9) Then
                         inch = 12 - Math.Abs(inch)
                         If feet >= 1 Then
@@ -198,11 +198,10 @@ Public Class TANK_3
                 FTC_F = FTC / 12
             Else
                 ' Inches times 2.54 gives centimetres, which are kept in inch despite the name.
-                ' CInt rounds to the nearest whole centimetre, so Diff lies between -0.5 and 0.5,
-                ' and only a positive remainder is snapped down to a quarter. Example: 100.3 cm
-                ' gives 100.25, so ANS = 1.0025 m.
+                ' Int keeps the whole centimetres, so Diff lies between 0 and 1 and is snapped
+                ' down to a quarter. Example: 100.3 cm gives 100.25, so ANS = 1.0025 m.
                 MULdist = MULdist * 2.54
-                currentNum = CInt(MULdist)
+                currentNum = Int(MULdist)
                 Dim Diff As Single = MULdist - currentNum
 
                 'Compare the difference
@@ -220,7 +219,7 @@ Public Class TANK_3
                 ET_CALIB.Text = String.Format("{0:0.000}", ANS) + " m "
                 ETC_M = ANS
                 FTC = FTC * 2.54
-                currentNum = CInt(FTC)
+                currentNum = Int(FTC)
                 Diff = FTC - currentNum
 
                 'Compare the difference
@@ -395,8 +394,8 @@ Public Class TANK_3
         Dim typZ() As String
 
 
-        ' Nothing is saved unless CheckTank_name returns 1.
-        If CheckTank_name(T_NAME.Text) = 1 Then
+        ' Nothing is saved unless CheckTank_name and CheckTank_numbers return 1.
+        If CheckTank_name(T_NAME.Text) = 1 AndAlso CheckTank_numbers(T_ID.Text, T_U.Text, T_H.Text, T_D.Text, T_DENSITY.Text) = 1 Then
             If CUSTOM <> 3 Then
                 fileReader = locpath + "\um_PROBE\GatewayPC_NET\" + "TANK_3.txt"
                 ' TANK_3.txt serves only as a template here. The edited lines go to a new file

@@ -63,7 +63,7 @@ Public Class TANK_5
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         ' Any result other than 1 stops the save before any file is written.
         Dim ch As Integer = CheckTank_name(Me.T_NAME.Text)
-        If ch <> 1 Then Exit Sub
+        If ch <> 1 OrElse CheckTank_numbers(Me.T_ID.Text, Me.T_U.Text, Me.T_D.Text, Me.T_DENSITY.Text) <> 1 Then Exit Sub
 
         Dim ss() As String
         Dim sfile As String
@@ -79,7 +79,6 @@ Public Class TANK_5
             ' TANK_5.txt serves as a template. The edited copy is written under the new tank name.
             sfile = locpath & "\um_PROBE\GatewayPC_NET\" & Me.T_NAME.Text & ".txt"
             IO.File.WriteAllLines(sfile, ss)
-            ' T_ID must hold an integer, or CInt throws.
             tankid = CInt(ss(1))
             sfile = locpath & "\um_PROBE\GatewayPC_NET\" & "TNK_IDX.TXT"
             ' Each save appends a new index line, even if the name is already listed.
@@ -297,10 +296,10 @@ Public Class TANK_5
             End Select
             If SIUNITS = 0 Then
                 If etcz > 0 Then
-                    ' This splits the inches into whole feet and the rest. CLng rounds to nearest,
-                    ' so 29.8 gives CLng 30, 2 feet and 5.8 inches.
-                    inch = etcz - (CLng(etcz) \ 12) * 12
-                    feet = CLng(etcz) \ 12
+                    ' This splits the inches into whole feet and the rest. Int keeps the whole
+                    ' inches, so 29.8 gives 29, 2 feet and 5.8 inches.
+                    inch = etcz - (Int(etcz) \ 12) * 12
+                    feet = Int(etcz) \ 12
                     If inch < -0.9 Then
                         inch = 12 - Math.Abs(inch)
                         If feet >= 1 Then
@@ -313,8 +312,8 @@ Public Class TANK_5
                 Me.ET_CALIB.Text = String.Format("{0:0}", feet) & " feet " & String.Format("{0:0.0}", inch) & " inches "
                 dm = etcz / 12
                 If ftcz > 0 Then
-                    inch = ftcz - (CLng(ftcz) \ 12) * 12
-                    feet = CLng(ftcz) \ 12
+                    inch = ftcz - (Int(ftcz) \ 12) * 12
+                    feet = Int(ftcz) \ 12
                     If inch < -0.9 Then
                         inch = 12 - Math.Abs(inch)
                         If feet >= 1 Then
@@ -336,7 +335,7 @@ Public Class TANK_5
             ' down to a quarter step. For example, 40.3 in = 102.362 cm gives 102 + 0.25 = 102.25
             ' cm, or 1.0225 m.
             etcz = etcz * 2.54
-            ehi = CInt(etcz)
+            ehi = Int(etcz)
             ehmrd = etcz - ehi
             If ehmrd >= 0 And ehmrd < 0.25 Then
                 ehmrd = 0
@@ -352,7 +351,7 @@ Public Class TANK_5
             Me.ET_CALIB.Text = String.Format("{0:0.000}", ehm) & " m "
             dm = ehm
             ftcz = ftcz * 2.54
-            ehi = CInt(ftcz)
+            ehi = Int(ftcz)
             ehmrd = ftcz - ehi
             If ehmrd >= 0 And ehmrd < 0.25 Then
                 ehmrd = 0
@@ -421,7 +420,7 @@ Public Class TANK_5
     End Sub
 
     Private Sub TANK_5_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        Me.Timer1.Enabled = True
+        Me.Timer1.Enabled = False
         ' This clears the open flag set at the end of loading.
         TANK5_FL = 0
     End Sub

@@ -43,7 +43,6 @@ Public Class TANK_6
             Me.Button1.Text = "UPDATE TANK DATA"
         End If
         tankid = TK6BUF(1)
-        SIUNITS = TK6BUF(3)
         SIUNITA = TK6BUF(3)
         If SIUNITS = SIUNITA Then
             feet = TK6BUF(4)
@@ -72,8 +71,9 @@ Public Class TANK_6
     End Sub
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
-        ' Nothing is saved and the form stays open unless CheckTank_name returns 1.
-        If CheckTank_name(Me.T_NAME.Text) = 1 Then
+        ' Nothing is saved and the form stays open unless CheckTank_name and CheckTank_numbers
+        ' return 1.
+        If CheckTank_name(Me.T_NAME.Text) = 1 AndAlso CheckTank_numbers(Me.T_ID.Text, Me.T_U.Text, Me.T_H.Text, Me.T_D.Text, Me.T_DENSITY.Text) = 1 Then
             Dim TK6BUF(), TK6B As Object
             If CUSTOM <> 6 Then
                 TK6B = locpath + "\um_PROBE\GatewayPC_NET\TANK_6.txt"
@@ -96,8 +96,6 @@ Public Class TANK_6
                 SW = File.AppendText(TK6B)
                 SW.WriteLine(Me.T_NAME.Text & "  ID=" & tankid)
                 SW.Close()
-                ' A non-numeric units field throws here, after the files have already been
-                ' written.
                 SIUNITS = CType(TK6BUF(3), Integer)
                 If SIUNITS = 0 Then
                     feet = TK6BUF(4)
@@ -337,12 +335,10 @@ Public Class TANK_6
                 End Select
                 If SIUNITS = 0 Then
                     If et > 0 Then
-                        ' The \ operator rounds its operands to whole numbers before dividing, so
-                        ' the inch part can come out negative. Example: 35.8 in gives 3 feet and
-                        ' -0.2 inches. Only a remainder below -0.9 is wrapped into the previous
-                        ' foot.
-                        inch = et - (et \ 12) * 12
-                        feet = et \ 12
+                        ' Int keeps the whole inches before dividing. Example: 35.8 in gives 2
+                        ' feet and 11.8 inches.
+                        inch = et - (Int(et) \ 12) * 12
+                        feet = Int(et) \ 12
                         If -0.9 > inch Then
                             inch = 12 - Math.Abs(inch)
                             If feet >= 1 Then
@@ -357,8 +353,8 @@ Public Class TANK_6
                     ' Readings are in inches; ett and fttf hold feet for the level calculation.
                     ett = et / 12
                     If ft1 > 0 Then
-                        inch = ft1 - (ft1 \ 12) * 12
-                        feet = ft1 \ 12
+                        inch = ft1 - (Int(ft1) \ 12) * 12
+                        feet = Int(ft1) \ 12
                         If -0.9 > inch Then
                             inch = 12 - Math.Abs(inch)
                             If feet >= 1 Then
@@ -376,11 +372,9 @@ Public Class TANK_6
                 Else
                     ' Inches go to centimetres, keep the whole centimetre, snap the fraction down
                     ' to a quarter, then divide by 100 for metres. Example: 10 in = 25.4 cm, which
-                    ' becomes 25.25 and shows as 0.253 m. CInt rounds to nearest, so inc can be
-                    ' negative. Only a non-negative inc is snapped; a negative one is kept as it
-                    ' is.
+                    ' becomes 25.25 and shows as 0.253 m.
                     et = (et * 2.54)
-                    ini = CInt(et)
+                    ini = Int(et)
                     inc = et - ini
                     If 0.0 <= inc And inc < 0.25 Then
                         inc = 0.0
@@ -396,7 +390,7 @@ Public Class TANK_6
                     Me.ET_CALIB.Text = String.Format("{0:0.000}", tnk) & " m "
                     ett = tnk
                     ft1 = (ft1 * 2.54)
-                    ini = CInt(ft1)
+                    ini = Int(ft1)
                     inc = ft1 - ini
                     If 0.0 <= inc And inc < 0.25 Then
                         inc = 0.0
@@ -464,7 +458,7 @@ Public Class TANK_6
     End Sub
 
     Private Sub TANK_6_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
-        Me.Timer1.Enabled = True
+        Me.Timer1.Enabled = False
         TANK6_FL = 0
     End Sub
 End Class

@@ -34,7 +34,6 @@ Public Class TANK_7
             Button1.Text = "UPDATE TANK DATA"
         End If
         tankid = ln(1)
-        SIUNITS = ln(3)
         SIUNITA = ln(3)
         If SIUNITS = SIUNITA Then
             feet = ln(4)
@@ -69,7 +68,7 @@ Public Class TANK_7
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
 
         Dim xpath$, ln$(), adr$
-        If CheckTank_name(T_NAME.Text) = 1 Then
+        If CheckTank_name(T_NAME.Text) = 1 AndAlso CheckTank_numbers(T_ID.Text, T_U.Text, T_H.Text, T_D.Text, T_DENSITY.Text) = 1 Then
 
 
         ' The TANK_7.txt file serves as a template. Its first seven lines are replaced and the
@@ -89,7 +88,6 @@ Public Class TANK_7
             adr = locpath & "\um_PROBE\GatewayPC_NET\" & T_NAME.Text & ".txt"
             xpath = adr
             System.IO.File.WriteAllLines(xpath, ln)
-            ' A non-numeric ID throws here, after the tank file has already been written.
             tankid = ln(1)
             xpath = locpath & "\um_PROBE\GatewayPC_NET\TNK_IDX.TXT"
             ' AppendText creates the index if it is missing. Every save adds a line, so saving the
@@ -323,10 +321,10 @@ Public Class TANK_7
                 End Select
                 If SIUNITS = 0 Then
                     If ETR > 0 Then
-                        ' \ rounds ETR to a whole number before dividing, so inch can come out
-                        ' slightly negative. For example, 23.6 gives feet 2 and inch −0.4.
-                        inch = ETR - ((ETR \ 12) * 12)
-                        feet = (ETR \ 12)
+                        ' Int keeps the whole inches before dividing. For example, 23.6 gives
+                        ' feet 1 and inch 11.6.
+                        inch = ETR - ((Int(ETR) \ 12) * 12)
+                        feet = (Int(ETR) \ 12)
                         If -0.9 > inch Then
                             inch = 12 - Abs(inch)
                             If feet >= 1 Then feet = feet - 1
@@ -338,8 +336,8 @@ Public Class TANK_7
                     ET_CALIB.Text = String.Format("{0:0}", feet) & " feet " & String.Format("{0:0.0}", inch) & " inches "
                     a1 = ETR / 12
                     If FTR > 0 Then
-                        inch = FTR - ((FTR \ 12) * 12)
-                        feet = (FTR \ 12)
+                        inch = FTR - ((Int(FTR) \ 12) * 12)
+                        feet = (Int(FTR) \ 12)
                         If -0.9 > inch Then
                             inch = 12 - Abs(inch)
                             If feet >= 1 Then
@@ -356,10 +354,9 @@ Public Class TANK_7
                     a2 = FTR / 12
                 Else
                     ETR = ETR * 2.54
-                    ' CInt rounds to nearest, so A1T lies in −0.5..0.5. Non-negative fractions
-                    ' snap down to a quarter centimetre: 101.3 cm gives 101.25 cm, or 1.0125 m.
-                    ' Negative fractions match no branch and are kept.
-                    I1 = CInt(ETR)
+                    ' Int keeps the whole centimetres, so A1T lies in 0..1 and snaps down to a
+                    ' quarter centimetre: 101.3 cm gives 101.25 cm, or 1.0125 m.
+                    I1 = Int(ETR)
                     A1T = ETR - I1
                     If 0 <= A1T And A1T < 0.25 Then
                         A1T = 0
@@ -375,7 +372,7 @@ Public Class TANK_7
                     ET_CALIB.Text = String.Format("{0:0.000}", calib) & " m "
                     ETC = calib
                     FTR = FTR * 2.54
-                    I1 = CInt(FTR)
+                    I1 = Int(FTR)
                     A1T = FTR - I1
                     If 0 <= A1T And A1T < 0.25 Then
                         A1T = 0
@@ -451,7 +448,7 @@ Public Class TANK_7
     End Sub
 
     Private Sub TANK_7_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
-        Timer1.Enabled = True
+        Timer1.Enabled = False
         TANK7_FL = 0
     End Sub
 End Class

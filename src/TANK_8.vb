@@ -57,7 +57,6 @@ Public Class TANK_8
         End If
         ' The timer computes only while this ID equals SensorID; a non-numeric ID throws.
         tankid = TANK_DATA(1)
-        SIUNITS = TANK_DATA(3)
         SIUNITA = TANK_DATA(3)
 
         If SIUNITS = SIUNITA Then
@@ -295,11 +294,10 @@ Public Class TANK_8
                 ' 2.54 for centimetres.
                 If SIUNITS = 0 Then
                     If hdm1 > 0 Then
-                        ' The \ operator rounds a Single to a whole number before dividing, so
-                        ' near a foot boundary the remainder can be slightly negative. Example:
-                        ' 17.8 gives 1 foot 5.8 inches.
-                        inch = hdm1 - (hdm1 \ 12) * 12
-                        feet = hdm1 \ 12
+                        ' Int keeps the whole inches before dividing. Example: 17.8 gives 1 foot
+                        ' 5.8 inches.
+                        inch = hdm1 - (Int(hdm1) \ 12) * 12
+                        feet = Int(hdm1) \ 12
                         If -0.9 > inch Then
                             inch = 12 - Math.Abs(inch)
                             If feet >= 1 Then
@@ -315,8 +313,8 @@ Public Class TANK_8
                     ' hd1 and hd2 are in feet on this path and in metres on the SI path.
                     hd1 = hdm1 / 12
                     If hdf1 > 0 Then
-                        inch = hdf1 - (hdf1 \ 12) * 12
-                        feet = hdf1 \ 12
+                        inch = hdf1 - (Int(hdf1) \ 12) * 12
+                        feet = Int(hdf1) \ 12
                         If -0.9 > inch Then
                             inch = 12 - Math.Abs(inch)
                             If feet >= 1 Then
@@ -335,11 +333,10 @@ Public Class TANK_8
 
                 Else
                     hdm1 = hdm1 * 2.54
-                    ' Assigning to Integer rounds to nearest rather than truncating, so only a
-                    ' remainder in [0, 0.5) is snapped down to a quarter centimetre; a negative
-                    ' remainder is kept. Example: 4 inches gives 10.16 cm, then 10 cm, then 0.100
+                    ' Int keeps the whole centimetres and the remainder is snapped down to a
+                    ' quarter centimetre. Example: 4 inches gives 10.16 cm, then 10 cm, then 0.100
                     ' m.
-                    Dim intpart As Integer = hdm1
+                    Dim intpart As Integer = Int(hdm1)
                     Dim rem1 As Single = hdm1 - intpart
                     If ((0 <= rem1) And (rem1 < 0.25)) Then
                         rem1 = 0
@@ -357,7 +354,7 @@ Public Class TANK_8
                     hd1 = rem2
 
                     hdf1 = hdf1 * 2.54
-                    intpart = hdf1
+                    intpart = Int(hdf1)
                     rem1 = hdf1 - intpart
                     If ((0 <= rem1) And (rem1 < 0.25)) Then
                         rem1 = 0
@@ -491,8 +488,9 @@ Public Class TANK_8
         Dim Tcheck As Integer
         Dim TANK_DATA() As String
         Dim sciezka As Object
-        ' Saves only when CheckTank_name returns 1.
+        ' Saves only when CheckTank_name and CheckTank_numbers return 1.
         Tcheck = CheckTank_name(T_NAME.Text)
+        If Tcheck = 1 Then Tcheck = CheckTank_numbers(T_ID.Text, T_U.Text, T_H.Text, T_H_2.Text, T_D.Text, T_W.Text, T_DENSITY.Text)
 
         If Tcheck = 1 Then
 
@@ -520,7 +518,7 @@ Public Class TANK_8
                 SW.WriteLine(T_NAME.Text & "  ID=" & tankid)
                 SW.Close()
                 ' Sets the units for the whole program. Values are taken as entered, without
-                ' conversion, and a non-numeric field throws.
+                ' conversion.
                 SIUNITS = TANK_DATA(3)
                 If SIUNITS = 0 Then
                     feet = TANK_DATA(4)
@@ -590,7 +588,7 @@ Public Class TANK_8
     End Sub
 
     Private Sub TANK_8_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        Timer1.Enabled = True
+        Timer1.Enabled = False
         TANK8_FL = 0
     End Sub
 

@@ -18,6 +18,25 @@ Public Class ControlTests
                    Assert.Equal("distance to selected point = " & (point \ 12) & " feet " & inches.ToString("0.0") & " inches   " & (point * 0.0254).ToString("0.000") & " m ", w.Label1.Text)
                    Assert.Equal("WindowOutMin: 0 feet 0.0 inches   0.000 m ", w.Label2.Text)
                    Assert.Equal("WindowOutMax: 0 feet 0.0 inches   0.000 m ", w.Label3.Text)
+                   ' Whole feet are cut, not rounded: 0.3 inch short of a foot is 11.7 inches.
+                   f64b = 72 * (point Mod 12) + 21.6F
+                   Ui.Raise(w.MSChart1, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, w.MSChart1.Width \ 2, w.MSChart1.Height \ 2, 0))
+                   Assert.StartsWith("distance to selected point = " & (point \ 12 - 1) & " feet 11.7 inches", w.Label1.Text)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub RadarEchoProfileConvertsTheLimitsWithTheSegmentOfTheMarker()
+        Ui.Run(Sub()
+                   Radar = 1 : radarRflag = 1 : mini_flg = 0 : miniprobe = 0 : SoftRev = 10
+                   switchP = 100000 : r0a = 54 : r0b = 0 : ra = 0 : rb = 0
+                   WindowOutTimer = 540 : WindowOutTimerM = 1080
+                   Dim w As PROBE_GATEWAY.Form3 = Forms.Form3
+                   w.Show()
+                   Ui.Pump(50)
+                   Ui.Raise(w.MSChart1, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, w.MSChart1.Width \ 2, w.MSChart1.Height \ 2, 0))
+                   Assert.Equal("WindowOutMin: 0 feet 10.0 inches   0.254 m ", w.Label2.Text)
+                   Assert.Equal("WindowOutMax: 1 feet 8.0 inches   0.508 m ", w.Label3.Text)
                End Sub)
     End Sub
 

@@ -48,6 +48,21 @@ Public Class DataLinkTests
                    main.MINIcalib.PerformClick()
                    Assert.Equal("1", Forms.calib_mini.SID1.Text)
                    Assert.Equal("71.5 F deg", Forms.calib_mini.TR1.Text)
+
+                   ' Whole feet and metres are cut, not rounded; the 20 mA distance in cm is its
+                   ' inches times 2.54.
+                   c.Close()
+                   Ui.Probe(1, "LEVEL=10", "ETCdist=2458")
+                   Ui.Pump(80)
+                   main.CALIBmenu.PerformClick()
+                   Assert.Equal("1 feet 11.7 inches ", Forms.Calibration_Data.ETD1.Text)
+                   Forms.Calibration_Data.Close()
+                   SIUNITS = 1
+                   Ui.Probe(1, "LEVEL=10", "ETCdist=4486")
+                   Ui.Pump(80)
+                   main.CALIBmenu.PerformClick()
+                   Assert.Equal("0 m 99.6 cm ", Forms.Calibration_Data.ETD1.Text)
+                   Assert.Equal("25.4 cm", Forms.Calibration_Data.FTD1.Text)
                End Sub)
     End Sub
 
@@ -66,6 +81,8 @@ Public Class DataLinkTests
                    Assert.Equal(0, setpointFlag)
 
                    Dim said As List(Of String) = Ui.Answering(Sub() mini.zonesetpoint.PerformClick(), "0")
+                   Assert.Equal("Wrong data, out of range", said.Last())
+                   said = Ui.Answering(Sub() mini.zonesetpoint.PerformClick(), "fifty")
                    Assert.Equal("Wrong data, out of range", said.Last())
                    Ui.Pump(80)
                    Assert.Equal(2, Ui.Commands().Length)

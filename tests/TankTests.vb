@@ -45,7 +45,7 @@ Public Class TankTests
     End Sub
 
     <Fact>
-    Public Sub ANameThatMakesNoFileNameIsRefusedAndNothingIsWritten()
+    Public Sub ANameThatMakesNoFileNameOrAFieldThatIsNoNumberIsRefusedAndNothingIsWritten()
         Ui.Run(Sub()
                    Dim data As String = Ui.FreshData()
                    CUSTOM = 0
@@ -57,6 +57,14 @@ Public Class TankTests
                            Dim said As List(Of String) = Ui.Answering(Sub() Ui.Find(Of Button)(w, "Button2").PerformClick())
                            Assert.Single(said)
                            Assert.True(w.Visible)
+                       Next
+                       Ui.Find(Of TextBox)(w, "T_NAME").Text = "NEW"
+                       For Each field As String In {"T_ID", "T_U", "T_DENSITY"}
+                           Dim before As String = Ui.Find(Of TextBox)(w, field).Text
+                           Ui.Find(Of TextBox)(w, field).Text = "X"
+                           Assert.Single(Ui.Answering(Sub() Ui.Find(Of Button)(w, "Button2").PerformClick()))
+                           Assert.True(w.Visible)
+                           Ui.Find(Of TextBox)(w, field).Text = before
                        Next
                        w.Close()
                    Next
@@ -82,6 +90,34 @@ Public Class TankTests
                        ' TANK_8 shows the space above the level.
                        Assert.Equal(If(n = 8, 60.0F, 40.0F), cutaway.Level)
                    Next
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub OpeningATankKeepsTheUnitsTheUserChose()
+        Ui.Run(Sub()
+                   Ui.FreshData()
+                   CUSTOM = 0
+                   For n As Integer = 1 To 8
+                       SIUNITS = 1
+                       OpenFromTanksWindow(n).Close()
+                       Assert.Equal(1, SIUNITS)
+                   Next
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub CalibrationHeightsAreSplitIntoWholeFeetAndInches()
+        Ui.Run(Sub()
+                   Ui.FreshData()
+                   CUSTOM = 0 : SIUNITS = 0 : SenFrq = 64 : switchP = 0 : f64a = 1 : f64b = 0
+                   ETCdist = 29.6F : FTCdist = 35.8F
+                   Dim w As Form = OpenFromTanksWindow(3)
+                   Ui.Find(Of Timer)(w, "Timer1").Interval = 20
+                   SensorID = 3
+                   Ui.Pump(80)
+                   Assert.Equal("2 feet 5.6 inches ", Ui.Find(Of Label)(w, "ET_CALIB").Text)
+                   Assert.Equal("2 feet 11.8 inches ", Ui.Find(Of Label)(w, "FT_CALIB").Text)
                End Sub)
     End Sub
 
