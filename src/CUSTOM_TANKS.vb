@@ -1,9 +1,7 @@
 Option Strict Off
 Option Explicit On
 
-Imports SymbolFactoryDotNet.Drawing
 Imports System.Drawing.Drawing2D
-Imports System.Drawing.SymbolStyle
 Imports Microsoft.Win32
 Imports SymbolFactoryDotNet
 Imports System.IntPtr

@@ -1,4 +1,3 @@
-Imports SymbolFactoryDotNet.Symbol_Library.ESRI.Geodatabase.ESRI_Symbology
 ''' <summary>
 ''' Controls come from the designer part; ER0 and ER1 start hidden.
 ''' </summary>
