@@ -106,9 +106,7 @@ Public Class TANK_8
         Dim hd1 As Single
         Dim hd2 As Single
         Dim hdm1 As Single
-        Dim hdm2 As Single
         Dim hdf1 As Single
-        Dim hdf2 As Single
         Dim pomiar As Single
 
         If tankid = SensorID Then
