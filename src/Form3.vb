@@ -417,7 +417,6 @@ Public Class Form3
                     feetd = Math.Abs((WindowOutTimer - r0b) / (r0a))
 
                     feetdm = Math.Abs((WindowOutTimerM - r0b) / (r0a))
-                    inches = fcopyy
                     inches = fcopyy - ((Int(fcopyy) \ 12) * 12)
                     feet = Int(fcopyy) \ 12
                     FEETO(fcopyy)

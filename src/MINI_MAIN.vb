@@ -56,11 +56,8 @@ Public Class MINI_MAIN
 
     Private Sub RESETp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         If StartDataLink = 0 And Radar = 0 And autoscanF = 0 And AllSensorsStatus = 0 And logprof = 0 Then
-            Dim str, ff As Object
-            str = "Reset max Temperature ?"
-            ff = MsgBox(str, MsgBoxStyle.OkCancel)
-            ' MsgBox returns 1 for OK, so Cancel leaves ResetProbe unchanged.
-            If ff = 1 Then ResetProbe = 1
+            ' Cancel leaves ResetProbe unchanged.
+            If MsgBox("Reset max Temperature ?", MsgBoxStyle.OkCancel) = MsgBoxResult.Ok Then ResetProbe = 1
 
         Else
             MsgBox("start data link to ultrasonic probe or turn off auto-scan and profile logging")

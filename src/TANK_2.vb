@@ -496,7 +496,6 @@ Public Class TANK_2
     End Sub
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
-        Dim str1 As String
         ' Nothing is saved unless CheckTank_name and CheckTank_numbers return 1.
         If PROBE_GATEWAY.CheckTank_name(T_NAME.Text) <> 1 OrElse PROBE_GATEWAY.CheckTank_numbers(T_ID.Text, T_U.Text, T_H.Text, T_D.Text, T_DENSITY.Text) <> 1 Then
             Exit Sub
@@ -526,8 +525,7 @@ Public Class TANK_2
             ' AppendText creates the index if it is missing. Saving the same name again adds a
             ' second line, in the form "NAME  ID=n".
             SW = System.IO.File.AppendText(tmp)
-            str1 = (T_NAME.Text & "  ID=" & tankid)
-            SW.WriteLine(str1)
+            SW.WriteLine(T_NAME.Text & "  ID=" & tankid)
             SW.Close()
 
             ' This changes the unit system for the whole gateway. Values load as entered, with no

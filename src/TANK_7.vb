@@ -11,13 +11,12 @@ Public Class TANK_7
 
     Private Sub TANK_7_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         PI = 3.14
-        Dim xpath$, ln$(), adr$
+        Dim xpath$, ln$()
         If CUSTOM <> 7 Then
-            adr = locpath & "\um_PROBE\GatewayPC_NET\TANK_7.txt"
+            xpath = locpath & "\um_PROBE\GatewayPC_NET\TANK_7.txt"
         Else
-            adr = locpath & "\um_PROBE\GatewayPC_NET\" & TNAME1 & ".txt"
+            xpath = locpath & "\um_PROBE\GatewayPC_NET\" & TNAME1 & ".txt"
         End If
-        xpath = adr
         ' The tank file must hold at least seven lines: name, ID, material, units flag (1 SI, 0
         ' not), length, diameter and density.
         ln = System.IO.File.ReadAllLines(xpath)
@@ -67,7 +66,7 @@ Public Class TANK_7
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
 
-        Dim xpath$, ln$(), adr$
+        Dim xpath$, ln$()
         If CheckTank_name(T_NAME.Text) = 1 AndAlso CheckTank_numbers(T_ID.Text, T_U.Text, T_H.Text, T_D.Text, T_DENSITY.Text) = 1 Then
 
 
@@ -75,8 +74,7 @@ Public Class TANK_7
         ' result is written under the new tank name, replacing any existing file of that name. Any
         ' lines beyond the seventh are carried over.
         If CUSTOM <> 7 Then
-            adr = locpath & "\um_PROBE\GatewayPC_NET\TANK_7.txt"
-            xpath = adr
+            xpath = locpath & "\um_PROBE\GatewayPC_NET\TANK_7.txt"
             ln = System.IO.File.ReadAllLines(xpath)
             ln(0) = T_NAME.Text
             ln(1) = T_ID.Text
@@ -85,8 +83,7 @@ Public Class TANK_7
             ln(4) = T_H.Text
             ln(5) = T_D.Text
             ln(6) = T_DENSITY.Text
-            adr = locpath & "\um_PROBE\GatewayPC_NET\" & T_NAME.Text & ".txt"
-            xpath = adr
+            xpath = locpath & "\um_PROBE\GatewayPC_NET\" & T_NAME.Text & ".txt"
             System.IO.File.WriteAllLines(xpath, ln)
             tankid = ln(1)
             xpath = locpath & "\um_PROBE\GatewayPC_NET\TNK_IDX.TXT"
@@ -115,8 +112,7 @@ Public Class TANK_7
         ElseIf CUSTOM = 7 Then
             ' In update mode the name box is read-only, so this path always names the file that
             ' was loaded.
-            adr = locpath & "\um_PROBE\GatewayPC_NET\" & T_NAME.Text & ".txt"
-            xpath = adr
+            xpath = locpath & "\um_PROBE\GatewayPC_NET\" & T_NAME.Text & ".txt"
             ln = System.IO.File.ReadAllLines(xpath)
             ln(0) = T_NAME.Text
             ln(1) = T_ID.Text
@@ -154,13 +150,12 @@ Public Class TANK_7
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         GroupBox1.Visible = True
-        Dim xpath$, ln$(), adr$
+        Dim xpath$, ln$()
         If CUSTOM <> 7 Then
-            adr = locpath & "\um_PROBE\GatewayPC_NET\TANK_7.txt"
+            xpath = locpath & "\um_PROBE\GatewayPC_NET\TANK_7.txt"
         Else
-            adr = locpath & "\um_PROBE\GatewayPC_NET\" & TNAME1 & ".txt"
+            xpath = locpath & "\um_PROBE\GatewayPC_NET\" & TNAME1 & ".txt"
         End If
-        xpath = adr
         ln = System.IO.File.ReadAllLines(xpath)
         T_NAME.Text = ln(0)
         T_ID.Text = ln(1)
