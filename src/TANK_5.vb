@@ -143,12 +143,12 @@ Public Class TANK_5
             sfile = locpath & "\um_PROBE\GatewayPC_NET\" & TNAME1 & ".txt"
         End If
         ss = IO.File.ReadAllLines(sfile)
-        Me.T_NAME.Text = CStr(ss(0))
-        Me.T_ID.Text = CStr(ss(1))
-        Me.T_MATERIAL.Text = CStr(ss(2))
-        Me.T_U.Text = CStr(ss(3))
-        Me.T_D.Text = CStr(ss(4))
-        Me.T_DENSITY.Text = CStr(ss(5))
+        Me.T_NAME.Text = ss(0)
+        Me.T_ID.Text = ss(1)
+        Me.T_MATERIAL.Text = ss(2)
+        Me.T_U.Text = ss(3)
+        Me.T_D.Text = ss(4)
+        Me.T_DENSITY.Text = ss(5)
         ' For a custom tank, the name picks the file the save reads and writes, so name and ID are
         ' locked.
         If CUSTOM = 5 Then

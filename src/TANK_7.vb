@@ -90,7 +90,7 @@ Public Class TANK_7
             ' AppendText creates the index if it is missing. Every save adds a line, so saving the
             ' same name twice leaves duplicate entries.
             SW = File.AppendText(xpath)
-            SW.WriteLine(T_NAME.Text & "  ID=" & CStr(tankid))
+            SW.WriteLine(T_NAME.Text & "  ID=" & tankid)
             SW.Close()
 
             SIUNITS = ln(3)
@@ -425,15 +425,15 @@ Public Class TANK_7
                 calib = ((srednica ^ 2 / 4) * Acos(1 - 2 * DL / srednica)) - (srednica / 2 - DL) * Math.Sqrt(srednica * DL - DL ^ 2)
                 ' Formatting to five decimals and assigning back to a Single rounds the volume
                 ' before it is scaled.
-                volume = CStr(String.Format("{0:0.00000}", calib * wysokosc))
+                volume = String.Format("{0:0.00000}", calib * wysokosc)
                 If SIUNITS = 0 Then
                     ' 7.48052 is US gallons per cubic foot and 1000 is litres per cubic metre.
                     ' Mass is volume times QM in the same unit system.
-                    VMETER.Text = CStr(String.Format("{0:0.00}", volume * 7.48052)) & " US gal"
-                    QMASS.Text = CStr(String.Format("{0:0.00}", volume * QM)) & " pound"
+                    VMETER.Text = String.Format("{0:0.00}", volume * 7.48052) & " US gal"
+                    QMASS.Text = String.Format("{0:0.00}", volume * QM) & " pound"
                 Else
-                    VMETER.Text = CStr(String.Format("{0:0.00}", volume * 1000)) & " liter"
-                    QMASS.Text = CStr(String.Format("{0:0.00}", volume * QM)) & " kg"
+                    VMETER.Text = String.Format("{0:0.00}", volume * 1000) & " liter"
+                    QMASS.Text = String.Format("{0:0.00}", volume * QM) & " kg"
 
 
                 End If
