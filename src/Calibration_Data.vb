@@ -241,7 +241,7 @@ Public Class Calibration_Data
         End If
     End Sub
 
-    Private Sub Label2_Click(sender As System.Object, e As System.EventArgs) Handles reflec_pc.Click
+    Private Sub reflec_pc_Click(sender As System.Object, e As System.EventArgs) Handles reflec_pc.Click
 
     End Sub
 

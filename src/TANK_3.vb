@@ -293,7 +293,7 @@ Public Class TANK_3
     End Sub
 
     Private Sub TANK_3_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim fileReader As String
+        Dim filePath As String
         Dim typZ() As String
 
         ' PI is 3.14 rather than Math.PI, so every volume is about 0.05% below the exact cylinder.
@@ -301,15 +301,15 @@ Public Class TANK_3
         PI = 3.14
 
         If CUSTOM <> 3 Then
-            fileReader = locpath + "\um_PROBE\GatewayPC_NET\" + "TANK_3.txt"
+            filePath = locpath + "\um_PROBE\GatewayPC_NET\" + "TANK_3.txt"
         Else
-            fileReader = locpath + "\um_PROBE\GatewayPC_NET\" + TNAME1 + ".txt"
+            filePath = locpath + "\um_PROBE\GatewayPC_NET\" + TNAME1 + ".txt"
         End If
 
         ' The tank file holds one value per line: name, ID, material, units flag (1 SI, 0 not SI),
         ' height, diameter, density. ReadAllLines throws if the file is missing, and a file with
         ' fewer than seven lines fails on indexing.
-        typZ = System.IO.File.ReadAllLines(fileReader)
+        typZ = System.IO.File.ReadAllLines(filePath)
 
 
         If CUSTOM = 3 Then
@@ -351,25 +351,25 @@ Public Class TANK_3
         End If
         SIUNITA = SIUNITS
         ' typZ is not changed above, so this writes the lines back as read.
-        System.IO.File.WriteAllLines(fileReader, typZ)
+        System.IO.File.WriteAllLines(filePath, typZ)
         Timer1.Enabled = True
         ' TANK3_FL marks this form as open; FormClosing clears it.
         TANK3_FL = 1
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-        Dim fileReader
+        Dim filePath
         Dim typZ()
         GroupBox1.Visible = True
 
 
         If CUSTOM <> 3 Then
-            fileReader = locpath + "\um_PROBE\GatewayPC_NET\" + "TANK_3.txt"
+            filePath = locpath + "\um_PROBE\GatewayPC_NET\" + "TANK_3.txt"
         Else
-            fileReader = locpath + "\um_PROBE\GatewayPC_NET\" + TNAME1 + ".txt"
+            filePath = locpath + "\um_PROBE\GatewayPC_NET\" + TNAME1 + ".txt"
         End If
 
-        typZ = System.IO.File.ReadAllLines(fileReader)
+        typZ = System.IO.File.ReadAllLines(filePath)
 
         T_NAME.Text = typZ(0) 'NAME 
         T_ID.Text = typZ(1)
@@ -390,18 +390,18 @@ Public Class TANK_3
     End Sub
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
-        Dim fileReader As String
+        Dim filePath As String
         Dim typZ() As String
 
 
         ' Nothing is saved unless CheckTank_name and CheckTank_numbers return 1.
         If CheckTank_name(T_NAME.Text) = 1 AndAlso CheckTank_numbers(T_ID.Text, T_U.Text, T_H.Text, T_D.Text, T_DENSITY.Text) = 1 Then
             If CUSTOM <> 3 Then
-                fileReader = locpath + "\um_PROBE\GatewayPC_NET\" + "TANK_3.txt"
+                filePath = locpath + "\um_PROBE\GatewayPC_NET\" + "TANK_3.txt"
                 ' TANK_3.txt serves only as a template here. The edited lines go to a new file
                 ' named after the tank, and every save appends another "NAME  ID=n" line to
                 ' TNK_IDX.TXT, even for a name already listed.
-                typZ = System.IO.File.ReadAllLines(fileReader)
+                typZ = System.IO.File.ReadAllLines(filePath)
 
                 typZ(0) = T_NAME.Text  'NAME 
                 typZ(1) = T_ID.Text
@@ -410,11 +410,11 @@ Public Class TANK_3
                 typZ(4) = T_H.Text
                 typZ(5) = T_D.Text
                 typZ(6) = T_DENSITY.Text
-                fileReader = locpath + "\um_PROBE\GatewayPC_NET\" + T_NAME.Text + ".txt"
-                System.IO.File.WriteAllLines(fileReader, typZ)
+                filePath = locpath + "\um_PROBE\GatewayPC_NET\" + T_NAME.Text + ".txt"
+                System.IO.File.WriteAllLines(filePath, typZ)
                 tankid = typZ(1)
-                fileReader = locpath + "\um_PROBE\GatewayPC_NET\" + "TNK_IDX.TXT"
-                SW = System.IO.File.AppendText(fileReader)
+                filePath = locpath + "\um_PROBE\GatewayPC_NET\" + "TNK_IDX.TXT"
+                SW = System.IO.File.AppendText(filePath)
                 SW.WriteLine(T_NAME.Text + "  ID=" + CStr(tankid))
 
                 SW.Close()
@@ -438,8 +438,8 @@ Public Class TANK_3
                 MsgBox("Tank data added to custom data base")
 
             ElseIf CUSTOM = 3 Then
-                fileReader = locpath + "\um_PROBE\GatewayPC_NET\" + T_NAME.Text + ".txt"
-                typZ = System.IO.File.ReadAllLines(fileReader)
+                filePath = locpath + "\um_PROBE\GatewayPC_NET\" + T_NAME.Text + ".txt"
+                typZ = System.IO.File.ReadAllLines(filePath)
 
                 typZ(0) = T_NAME.Text  'NAME 
                 typZ(1) = T_ID.Text
@@ -448,7 +448,7 @@ Public Class TANK_3
                 typZ(4) = T_H.Text
                 typZ(5) = T_D.Text
                 typZ(6) = T_DENSITY.Text
-                System.IO.File.WriteAllLines(fileReader, typZ)
+                System.IO.File.WriteAllLines(filePath, typZ)
                 tankid = typZ(1)
                 SIUNITS = typZ(3)
                 If SIUNITS = 0 Then
