@@ -21,15 +21,15 @@ Public Class TANK_2
         PI = 3.14
         ' With CUSTOM = 2 the file is the custom record named by TNAME1. Otherwise the default
         ' TANK_2.txt is read.
-        If PROBE_GATEWAY.CUSTOM <> 2 Then
-            tmp = PROBE_GATEWAY.locpath & "\um_PROBE\GatewayPC_NET\TANK_2.txt"
+        If CUSTOM <> 2 Then
+            tmp = locpath & "\um_PROBE\GatewayPC_NET\TANK_2.txt"
         Else
-            tmp = PROBE_GATEWAY.locpath & "\um_PROBE\GatewayPC_NET\" & PROBE_GATEWAY.TNAME1 & ".txt"
+            tmp = locpath & "\um_PROBE\GatewayPC_NET\" & TNAME1 & ".txt"
         End If
 
         Dim strArrayLine() As Object = System.IO.File.ReadAllLines(tmp)
 
-        If PROBE_GATEWAY.CUSTOM = 2 Then
+        If CUSTOM = 2 Then
             Me.Text = strArrayLine(0)
             TANK_VOLUME.Visible = True
             VMETER.Visible = True
@@ -51,7 +51,7 @@ Public Class TANK_2
         ' Dimensions and density are converted to the unit system in use. Example: 10 ft becomes
         ' 3.048 m, and 62.4 lb/ft³ becomes about 999.55 kg/m³. If the units already match, the
         ' values load unchanged.
-        If PROBE_GATEWAY.SIUNITS = SIUNITA Then
+        If SIUNITS = SIUNITA Then
 
             feet = strArrayLine(4)
             wysokosc = feet
@@ -59,7 +59,7 @@ Public Class TANK_2
             srednica = feet
         
             QM = strArrayLine(6)
-        ElseIf PROBE_GATEWAY.SIUNITS = 1 And SIUNITA = 0 Then
+        ElseIf SIUNITS = 1 And SIUNITA = 0 Then
 
             feet = strArrayLine(4)
             wysokosc = feet * 0.3048
@@ -68,7 +68,7 @@ Public Class TANK_2
 
             QM = strArrayLine(6) * 16.01846
 
-        ElseIf PROBE_GATEWAY.SIUNITS = 0 And SIUNITA = 1 Then
+        ElseIf SIUNITS = 0 And SIUNITA = 1 Then
             feet = strArrayLine(4)
             wysokosc = 3.2808 * feet
             feet = strArrayLine(5)
@@ -79,13 +79,13 @@ Public Class TANK_2
         End If
         ' Now that the values are in the current units, marking them as such stops Timer1_Tick
         ' from converting them a second time.
-        SIUNITA = PROBE_GATEWAY.SIUNITS
+        SIUNITA = SIUNITS
 
 
         System.IO.File.WriteAllLines(tmp, CType(strArrayLine, String()))
         Timer1.Enabled = True
         ' Set while the form is open and cleared in TANK_2_FormClosing.
-        PROBE_GATEWAY.TANK2_FL = 1
+        TANK2_FL = 1
 
        
     End Sub
@@ -104,8 +104,8 @@ Public Class TANK_2
 
         ' Values update only while the gateway's current sensor matches this tank's ID. Otherwise
         ' every label keeps its last text.
-        If tankid = PROBE_GATEWAY.SensorID Then
-            CutawayControl1.Level = My.Forms.Form1.MSChart2.Data
+        If tankid = SensorID Then
+            CutawayControl1.Level = Form1.MSChart2.Data
             '=========================================================================================
             '                                        SOFTWARE CONSTANTS - CABLE LENGTH
             '=========================================================================================
@@ -113,158 +113,158 @@ Public Class TANK_2
                 ' Each sensor type has its own coefficient pair, and (dist - b) / a inverts the
                 ' fit dist = a * x + b. Example: a = 2, b = 10 and dist 50 give 20. If SenFrq
                 ' matches no case, ETCD and FTCD stay 0.
-                Select Case PROBE_GATEWAY.SenFrq
+                Select Case SenFrq
 
                     Case 0
 
                         ' Revisions above 10 use three segments split at switchP0 and switchP.
                         ' Revisions of 10 or less use two, split at switchP.
-                        If PROBE_GATEWAY.SoftRev > 10 Then
-                            If PROBE_GATEWAY.ETCdist > PROBE_GATEWAY.switchP Then
-                                ETCD = (PROBE_GATEWAY.ETCdist - PROBE_GATEWAY.rb) / PROBE_GATEWAY.ra
+                        If SoftRev > 10 Then
+                            If ETCdist > switchP Then
+                                ETCD = (ETCdist - rb) / ra
 
-                            ElseIf PROBE_GATEWAY.ETCdist > PROBE_GATEWAY.switchP0 And PROBE_GATEWAY.ETCdist <= PROBE_GATEWAY.switchP Then
-                                ETCD = (PROBE_GATEWAY.ETCdist - PROBE_GATEWAY.r1b) / PROBE_GATEWAY.r1a
+                            ElseIf ETCdist > switchP0 And ETCdist <= switchP Then
+                                ETCD = (ETCdist - r1b) / r1a
                             Else
-                                ETCD = (PROBE_GATEWAY.ETCdist - PROBE_GATEWAY.r0b) / PROBE_GATEWAY.r0a
+                                ETCD = (ETCdist - r0b) / r0a
                             End If
 
-                            If PROBE_GATEWAY.FTCdist > PROBE_GATEWAY.switchP Then
-                                FTCD = (PROBE_GATEWAY.FTCdist - PROBE_GATEWAY.rb) / PROBE_GATEWAY.ra
+                            If FTCdist > switchP Then
+                                FTCD = (FTCdist - rb) / ra
 
-                            ElseIf PROBE_GATEWAY.FTCdist > PROBE_GATEWAY.switchP0 And PROBE_GATEWAY.FTCdist <= PROBE_GATEWAY.switchP Then
-                                FTCD = (PROBE_GATEWAY.FTCdist - PROBE_GATEWAY.r1b) / PROBE_GATEWAY.r1a
+                            ElseIf FTCdist > switchP0 And FTCdist <= switchP Then
+                                FTCD = (FTCdist - r1b) / r1a
                             Else
-                                FTCD = (PROBE_GATEWAY.FTCdist - PROBE_GATEWAY.r0b) / PROBE_GATEWAY.r0a
+                                FTCD = (FTCdist - r0b) / r0a
                             End If
                          End If
 
                          
-                        If PROBE_GATEWAY.SoftRev <= 10 Then
-                            If PROBE_GATEWAY.ETCdist > PROBE_GATEWAY.switchP Then
-                                ETCD = (PROBE_GATEWAY.ETCdist - PROBE_GATEWAY.rb) / PROBE_GATEWAY.ra
+                        If SoftRev <= 10 Then
+                            If ETCdist > switchP Then
+                                ETCD = (ETCdist - rb) / ra
 
                             Else
-                                ETCD = (PROBE_GATEWAY.ETCdist - PROBE_GATEWAY.r0b) / PROBE_GATEWAY.r0a
+                                ETCD = (ETCdist - r0b) / r0a
                             End If
-                            If PROBE_GATEWAY.FTCdist > PROBE_GATEWAY.switchP Then
-                                FTCD = (PROBE_GATEWAY.FTCdist - PROBE_GATEWAY.rb) / PROBE_GATEWAY.ra
+                            If FTCdist > switchP Then
+                                FTCD = (FTCdist - rb) / ra
 
                             Else
-                                FTCD = (PROBE_GATEWAY.FTCdist - PROBE_GATEWAY.r0b) / PROBE_GATEWAY.r0a
+                                FTCD = (FTCdist - r0b) / r0a
                             End If
                         End If
 
 
                     Case 64
 
-                        If PROBE_GATEWAY.ETCdist > PROBE_GATEWAY.switchP Then
-                            ETCD = (PROBE_GATEWAY.ETCdist - PROBE_GATEWAY.f64b) / PROBE_GATEWAY.f64a
+                        If ETCdist > switchP Then
+                            ETCD = (ETCdist - f64b) / f64a
 
                         Else
-                            ETCD = (PROBE_GATEWAY.ETCdist - PROBE_GATEWAY.f64d) / PROBE_GATEWAY.f64c
+                            ETCD = (ETCdist - f64d) / f64c
                         End If
                         ' A full-tank distance of zero or less gives FTCD = 0. The empty-tank
                         ' distance has no such guard.
-                        If PROBE_GATEWAY.FTCdist > PROBE_GATEWAY.switchP Then
-                            FTCD = (PROBE_GATEWAY.FTCdist - PROBE_GATEWAY.f64b) / PROBE_GATEWAY.f64a
-                        ElseIf PROBE_GATEWAY.FTCdist > 0 Then
-                            FTCD = (PROBE_GATEWAY.FTCdist - PROBE_GATEWAY.f64d) / PROBE_GATEWAY.f64c
+                        If FTCdist > switchP Then
+                            FTCD = (FTCdist - f64b) / f64a
+                        ElseIf FTCdist > 0 Then
+                            FTCD = (FTCdist - f64d) / f64c
                         Else
                             FTCD = 0
                         End If
 
                     Case 69
 
-                        If PROBE_GATEWAY.ETCdist > PROBE_GATEWAY.switchP Then
-                            ETCD = (PROBE_GATEWAY.ETCdist - PROBE_GATEWAY.f69b) / PROBE_GATEWAY.f69a
+                        If ETCdist > switchP Then
+                            ETCD = (ETCdist - f69b) / f69a
 
                         Else
-                            ETCD = (PROBE_GATEWAY.ETCdist - PROBE_GATEWAY.f69d) / PROBE_GATEWAY.f69c
+                            ETCD = (ETCdist - f69d) / f69c
                         End If
-                        If PROBE_GATEWAY.FTCdist > PROBE_GATEWAY.switchP Then
-                            FTCD = (PROBE_GATEWAY.FTCdist - PROBE_GATEWAY.f69b) / PROBE_GATEWAY.f69a
-                        ElseIf PROBE_GATEWAY.FTCdist > 0 Then
-                            FTCD = (PROBE_GATEWAY.FTCdist - PROBE_GATEWAY.f69d) / PROBE_GATEWAY.f69c
+                        If FTCdist > switchP Then
+                            FTCD = (FTCdist - f69b) / f69a
+                        ElseIf FTCdist > 0 Then
+                            FTCD = (FTCdist - f69d) / f69c
                         Else
                             FTCD = 0
                         End If
                     Case 80
 
-                        If PROBE_GATEWAY.ETCdist > PROBE_GATEWAY.switchP Then
-                            ETCD = (PROBE_GATEWAY.ETCdist - PROBE_GATEWAY.f80b) / PROBE_GATEWAY.f80a
+                        If ETCdist > switchP Then
+                            ETCD = (ETCdist - f80b) / f80a
 
                         Else
-                            ETCD = (PROBE_GATEWAY.ETCdist - PROBE_GATEWAY.f80d) / PROBE_GATEWAY.f80c
+                            ETCD = (ETCdist - f80d) / f80c
                         End If
-                        If PROBE_GATEWAY.FTCdist > PROBE_GATEWAY.switchP Then
-                            FTCD = (PROBE_GATEWAY.FTCdist - PROBE_GATEWAY.f80b) / PROBE_GATEWAY.f80a
-                        ElseIf PROBE_GATEWAY.FTCdist > 0 Then
-                            FTCD = (PROBE_GATEWAY.FTCdist - PROBE_GATEWAY.f80d) / PROBE_GATEWAY.f80c
+                        If FTCdist > switchP Then
+                            FTCD = (FTCdist - f80b) / f80a
+                        ElseIf FTCdist > 0 Then
+                            FTCD = (FTCdist - f80d) / f80c
                         Else
                             FTCD = 0
                         End If
 
                     Case 148
 
-                        If PROBE_GATEWAY.ETCdist > PROBE_GATEWAY.switchP Then
-                            ETCD = (PROBE_GATEWAY.ETCdist - PROBE_GATEWAY.f140b) / PROBE_GATEWAY.f140a
+                        If ETCdist > switchP Then
+                            ETCD = (ETCdist - f140b) / f140a
 
                         Else
-                            ETCD = (PROBE_GATEWAY.ETCdist - PROBE_GATEWAY.f140d) / PROBE_GATEWAY.f140c
+                            ETCD = (ETCdist - f140d) / f140c
                         End If
-                        If PROBE_GATEWAY.FTCdist > PROBE_GATEWAY.switchP Then
-                            FTCD = (PROBE_GATEWAY.FTCdist - PROBE_GATEWAY.f140b) / PROBE_GATEWAY.f140a
-                        ElseIf PROBE_GATEWAY.FTCdist > 0 Then
-                            FTCD = (PROBE_GATEWAY.FTCdist - PROBE_GATEWAY.f140d) / PROBE_GATEWAY.f140c
+                        If FTCdist > switchP Then
+                            FTCD = (FTCdist - f140b) / f140a
+                        ElseIf FTCdist > 0 Then
+                            FTCD = (FTCdist - f140d) / f140c
                         Else
                             FTCD = 0
                         End If
 
                     Case 51
 
-                        If PROBE_GATEWAY.ETCdist > PROBE_GATEWAY.switchP Then
-                            ETCD = (PROBE_GATEWAY.ETCdist - PROBE_GATEWAY.f52b) / PROBE_GATEWAY.f52a
+                        If ETCdist > switchP Then
+                            ETCD = (ETCdist - f52b) / f52a
 
                         Else
-                            ETCD = (PROBE_GATEWAY.ETCdist - PROBE_GATEWAY.f52d) / PROBE_GATEWAY.f52c
+                            ETCD = (ETCdist - f52d) / f52c
                         End If
-                        If PROBE_GATEWAY.FTCdist > PROBE_GATEWAY.switchP Then
-                            FTCD = (PROBE_GATEWAY.FTCdist - PROBE_GATEWAY.f52b) / PROBE_GATEWAY.f52a
-                        ElseIf PROBE_GATEWAY.FTCdist > 0 Then
-                            FTCD = (PROBE_GATEWAY.FTCdist - PROBE_GATEWAY.f52d) / PROBE_GATEWAY.f52c
+                        If FTCdist > switchP Then
+                            FTCD = (FTCdist - f52b) / f52a
+                        ElseIf FTCdist > 0 Then
+                            FTCD = (FTCdist - f52d) / f52c
                         Else
                             FTCD = 0
                         End If
 
                     Case 45
 
-                        If PROBE_GATEWAY.ETCdist > PROBE_GATEWAY.switchP Then
-                            ETCD = (PROBE_GATEWAY.ETCdist - PROBE_GATEWAY.f45b) / PROBE_GATEWAY.f45a
+                        If ETCdist > switchP Then
+                            ETCD = (ETCdist - f45b) / f45a
 
                         Else
-                            ETCD = (PROBE_GATEWAY.ETCdist - PROBE_GATEWAY.f45d) / PROBE_GATEWAY.f45c
+                            ETCD = (ETCdist - f45d) / f45c
                         End If
-                        If PROBE_GATEWAY.FTCdist > PROBE_GATEWAY.switchP Then
-                            FTCD = (PROBE_GATEWAY.FTCdist - PROBE_GATEWAY.f45b) / PROBE_GATEWAY.f45a
-                        ElseIf PROBE_GATEWAY.FTCdist > 0 Then
-                            FTCD = (PROBE_GATEWAY.FTCdist - PROBE_GATEWAY.f45d) / PROBE_GATEWAY.f45c
+                        If FTCdist > switchP Then
+                            FTCD = (FTCdist - f45b) / f45a
+                        ElseIf FTCdist > 0 Then
+                            FTCD = (FTCdist - f45d) / f45c
                         Else
                             FTCD = 0
                         End If
 
                     Case 25
 
-                        If PROBE_GATEWAY.ETCdist > PROBE_GATEWAY.switchP Then
-                            ETCD = (PROBE_GATEWAY.ETCdist - PROBE_GATEWAY.f25b) / PROBE_GATEWAY.f25a
+                        If ETCdist > switchP Then
+                            ETCD = (ETCdist - f25b) / f25a
 
                         Else
-                            ETCD = (PROBE_GATEWAY.ETCdist - PROBE_GATEWAY.f25d) / PROBE_GATEWAY.f25c
+                            ETCD = (ETCdist - f25d) / f25c
                         End If
-                        If PROBE_GATEWAY.FTCdist > PROBE_GATEWAY.switchP Then
-                            FTCD = (PROBE_GATEWAY.FTCdist - PROBE_GATEWAY.f25b) / PROBE_GATEWAY.f25a
-                        ElseIf PROBE_GATEWAY.FTCdist > 0 Then
-                            FTCD = (PROBE_GATEWAY.FTCdist - PROBE_GATEWAY.f25d) / PROBE_GATEWAY.f25c
+                        If FTCdist > switchP Then
+                            FTCD = (FTCdist - f25b) / f25a
+                        ElseIf FTCdist > 0 Then
+                            FTCD = (FTCdist - f25d) / f25c
                         Else
                             FTCD = 0
                         End If
@@ -272,7 +272,7 @@ Public Class TANK_2
                 End Select
 
                 ' Here ETCD and FTCD are in inches.
-                If PROBE_GATEWAY.SIUNITS = 0 Then
+                If SIUNITS = 0 Then
                     'USA UNITS FEET/INCHES
                     If ETCD > 0 Then
                         ' Int keeps the whole inches, so inch runs from 0 to 12. Example: 29.7
@@ -371,45 +371,45 @@ Public Class TANK_2
 
                 ' Any failure in the conversion is logged as error 3, and the tick goes on. plast
                 ' and srednia keep whatever was assigned before the throw, or 0.
-                PROBE_GATEWAY.ErrNum = 3
-                PROBE_GATEWAY.ErrLog(PROBE_GATEWAY.ErrNum, ex.Message)
+                ErrNum = 3
+                ErrLog(ErrNum, ex.Message)
 
             End Try
             '=========================================================================================================
-            If SIUNITA <> PROBE_GATEWAY.SIUNITS Then
-                If PROBE_GATEWAY.SIUNITS = 1 And SIUNITA = 0 Then       'FEET TO METRES
+            If SIUNITA <> SIUNITS Then
+                If SIUNITS = 1 And SIUNITA = 0 Then       'FEET TO METRES
 
                     wysokosc = wysokosc * 0.3048
                     srednica = srednica * 0.3048
                     QM = QM * 16.01846
 
 
-                ElseIf PROBE_GATEWAY.SIUNITS = 0 And SIUNITA = 1 Then  'METRES TO FEET
+                ElseIf SIUNITS = 0 And SIUNITA = 1 Then  'METRES TO FEET
 
                     wysokosc = 3.28084 * wysokosc
                     srednica = 3.28084 * srednica
                     QM = QM * 0.062427
 
                 End If
-                SIUNITA = PROBE_GATEWAY.SIUNITS
+                SIUNITA = SIUNITS
             End If
             ' ========================================================================================================
-            If PROBE_GATEWAY.SIUNITS = 0 Then
+            If SIUNITS = 0 Then
                 ' Volume is the cylinder cross-section times the level above the T_FEET offset.
                 ' Example: diameter 10 ft, level 8 ft, offset 0 gives 3.14 * 25 * 8 = 628 ft³.
                 ' That is 4697.77 US gal, or 39187.2 lb at density 62.4. Each branch uses the
                 ' larger of plast and srednia.
                 If plast >= srednia Then
-                    If plast - PROBE_GATEWAY.T_FEET / 12 >= 0 Then
+                    If plast - T_FEET / 12 >= 0 Then
                         ' The formatted string converts back to Single, so volume keeps at most
                         ' five decimals.
-                        volume = String.Format("{0:0.00000}", PI * ((srednica ^ 2) / 4) * (plast - PROBE_GATEWAY.T_FEET / 12))
+                        volume = String.Format("{0:0.00000}", PI * ((srednica ^ 2) / 4) * (plast - T_FEET / 12))
                         VMETER.Text = String.Format("{0:0.00}", volume * 7.48052) & " US gal"
                         QMASS.Text = String.Format("{0:0.00}", volume * QM) & " pound"
                     End If
                 ElseIf plast < srednia Then
-                    If srednia - PROBE_GATEWAY.T_FEET / 12 >= 0 Then
-                        volume = String.Format("{0:0.00000}", PI * ((srednica ^ 2) / 4) * (srednia - PROBE_GATEWAY.T_FEET / 12))
+                    If srednia - T_FEET / 12 >= 0 Then
+                        volume = String.Format("{0:0.00000}", PI * ((srednica ^ 2) / 4) * (srednia - T_FEET / 12))
                         VMETER.Text = String.Format("{0:0.00}", volume * 7.48052) & " US gal"
                         QMASS.Text = String.Format("{0:0.00}", volume * QM) & " pound"
                     End If
@@ -418,16 +418,16 @@ Public Class TANK_2
                 ' Example: diameter 3 m, level 2 m, offset 0 gives 3.14 * 9 / 4 * 2 = 14.13 m³.
                 ' That is 14130 liter, or 14130 kg at density 1000.
                 If plast >= srednia Then
-                    If plast - PROBE_GATEWAY.T_METER >= 0 Then
-                        volume = String.Format("{0:0.00000}", PI * ((srednica ^ 2) / 4) * (plast - PROBE_GATEWAY.T_METER))
+                    If plast - T_METER >= 0 Then
+                        volume = String.Format("{0:0.00000}", PI * ((srednica ^ 2) / 4) * (plast - T_METER))
                         VMETER.Text = String.Format("{0:0.00}", volume * 1000) & " liter"
                         QMASS.Text = String.Format("{0:0.00}", volume * QM) & " kg"
                     End If
 
                 ElseIf plast < srednia Then
-                    If srednia - PROBE_GATEWAY.T_METER >= 0 Then
+                    If srednia - T_METER >= 0 Then
 
-                        volume = String.Format("{0:0.00000}", PI * ((srednica ^ 2) / 4) * (srednia - PROBE_GATEWAY.T_METER))
+                        volume = String.Format("{0:0.00000}", PI * ((srednica ^ 2) / 4) * (srednia - T_METER))
                         VMETER.Text = String.Format("{0:0.00}", volume * 1000) & " liter"
                         QMASS.Text = String.Format("{0:0.00}", volume * QM) & " kg"
                     End If
@@ -443,7 +443,7 @@ Public Class TANK_2
     ''' </summary>
     Private Sub TANK_2_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Timer1.Enabled = False
-        PROBE_GATEWAY.TANK2_FL = 0
+        TANK2_FL = 0
     End Sub
 
     Private Sub Button2_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -466,10 +466,10 @@ Public Class TANK_2
 
         GroupBox1.Visible = True
         Dim tmp As Object
-        If PROBE_GATEWAY.CUSTOM <> 2 Then
-            tmp = PROBE_GATEWAY.locpath & "\um_PROBE\GatewayPC_NET\TANK_2.txt"
+        If CUSTOM <> 2 Then
+            tmp = locpath & "\um_PROBE\GatewayPC_NET\TANK_2.txt"
         Else
-            tmp = PROBE_GATEWAY.locpath & "\um_PROBE\GatewayPC_NET\" & PROBE_GATEWAY.TNAME1 & ".txt"
+            tmp = locpath & "\um_PROBE\GatewayPC_NET\" & TNAME1 & ".txt"
         End If
         Dim ff() As Object = System.IO.File.ReadAllLines(tmp)
 
@@ -483,7 +483,7 @@ Public Class TANK_2
 
         ' In custom mode Button2_Click builds the file path from T_NAME. Locking the name keeps
         ' the save aimed at the file that was loaded.
-        If PROBE_GATEWAY.CUSTOM = 2 Then
+        If CUSTOM = 2 Then
             T_NAME.ReadOnly = True
             T_ID.ReadOnly = True
         Else
@@ -497,15 +497,15 @@ Public Class TANK_2
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         ' Nothing is saved unless CheckTank_name and CheckTank_numbers return 1.
-        If PROBE_GATEWAY.CheckTank_name(T_NAME.Text) <> 1 OrElse PROBE_GATEWAY.CheckTank_numbers(T_ID.Text, T_U.Text, T_H.Text, T_D.Text, T_DENSITY.Text) <> 1 Then
+        If CheckTank_name(T_NAME.Text) <> 1 OrElse CheckTank_numbers(T_ID.Text, T_U.Text, T_H.Text, T_D.Text, T_DENSITY.Text) <> 1 Then
             Exit Sub
         End If
 
         ' Default mode uses TANK_2.txt only as a template. The record goes to a new file named
         ' after T_NAME, which overwrites any file of that name, and TANK_2.txt stays unchanged.
-        If PROBE_GATEWAY.CUSTOM <> 2 Then
+        If CUSTOM <> 2 Then
             Dim tmp As Object
-            tmp = PROBE_GATEWAY.locpath & "\um_PROBE\GatewayPC_NET\TANK_2.txt"
+            tmp = locpath & "\um_PROBE\GatewayPC_NET\TANK_2.txt"
 
 
             Dim strArrayLine() As Object = System.IO.File.ReadAllLines(tmp)
@@ -517,11 +517,11 @@ Public Class TANK_2
             strArrayLine(5) = T_D.Text
             strArrayLine(6) = T_DENSITY.Text
 
-            tmp = PROBE_GATEWAY.locpath & "\um_PROBE\GatewayPC_NET\" & T_NAME.Text & ".txt"
+            tmp = locpath & "\um_PROBE\GatewayPC_NET\" & T_NAME.Text & ".txt"
             System.IO.File.WriteAllLines(tmp, CType(strArrayLine, String()))
             tankid = strArrayLine(1)
 
-            tmp = PROBE_GATEWAY.locpath & "\um_PROBE\GatewayPC_NET\TNK_IDX.TXT"
+            tmp = locpath & "\um_PROBE\GatewayPC_NET\TNK_IDX.TXT"
             ' AppendText creates the index if it is missing. Saving the same name again adds a
             ' second line, in the form "NAME  ID=n".
             SW = System.IO.File.AppendText(tmp)
@@ -530,8 +530,8 @@ Public Class TANK_2
 
             ' This changes the unit system for the whole gateway. Values load as entered, with no
             ' conversion.
-            PROBE_GATEWAY.SIUNITS = strArrayLine(3)
-            If PROBE_GATEWAY.SIUNITS = 0 Then
+            SIUNITS = strArrayLine(3)
+            If SIUNITS = 0 Then
                 'tank calculate
                 feet = strArrayLine(4)
                 wysokosc = feet
@@ -540,7 +540,7 @@ Public Class TANK_2
                 QM = strArrayLine(6)
 
 
-            ElseIf PROBE_GATEWAY.SIUNITS = 1 Then
+            ElseIf SIUNITS = 1 Then
                 'tank calculate 
 
                 feet = strArrayLine(4)
@@ -551,9 +551,9 @@ Public Class TANK_2
 
             End If
             MsgBox("Tank data added to custom data base")
-        ElseIf PROBE_GATEWAY.CUSTOM = 2 Then
+        ElseIf CUSTOM = 2 Then
             Dim tmp As Object
-            tmp = PROBE_GATEWAY.locpath & "\um_PROBE\GatewayPC_NET\" & T_NAME.Text & ".txt"
+            tmp = locpath & "\um_PROBE\GatewayPC_NET\" & T_NAME.Text & ".txt"
 
             ' The record must already exist under this name. ReadAllLines throws if it does not.
             Dim strArrayLine() As Object = System.IO.File.ReadAllLines(tmp)
@@ -568,8 +568,8 @@ Public Class TANK_2
             System.IO.File.WriteAllLines(tmp, CType(strArrayLine, String()))
             tankid = strArrayLine(1)
 
-            PROBE_GATEWAY.SIUNITS = strArrayLine(3)
-            If PROBE_GATEWAY.SIUNITS = 0 Then
+            SIUNITS = strArrayLine(3)
+            If SIUNITS = 0 Then
                 'tank calculate
                 feet = strArrayLine(4)
                 wysokosc = feet
@@ -578,7 +578,7 @@ Public Class TANK_2
                 QM = strArrayLine(6)
 
 
-            ElseIf PROBE_GATEWAY.SIUNITS = 1 Then
+            ElseIf SIUNITS = 1 Then
                 'tank calculate 
 
                 feet = strArrayLine(4)
