@@ -164,7 +164,7 @@ Public Class TANK_3
                     ' between 0 and 12. Example: 29.6 gives 2 feet 5.6 inches.
                     inch = MULdist - (Int(MULdist) \ 12) * 12
                     feet = Int(MULdist) \ 12
-                    If inch < (0 - 0.9) Then
+                    If inch < -0.9 Then
                         inch = 12 - Math.Abs(inch)
                         If feet >= 1 Then
                             feet -= 1
@@ -181,7 +181,7 @@ Public Class TANK_3
                 If FTC > 0 Then
                     inch = FTC - (Int(FTC) \ 12) * 12
                     feet = Int(FTC) \ 12
-                    If inch < (0 - 0.9) Then
+                    If inch < -0.9 Then
                         inch = 12 - Math.Abs(inch)
                         If feet >= 1 Then
                             feet -= 1
