@@ -243,7 +243,9 @@ Partial Class CUSTOM_TANKS
                 group.Text = ss(0)
                 panelID(n - 1) = CInt(ss(1))
                 panelUnits(n - 1) = CInt(ss(3))
-                panelHeight(n - 1) = CSng(ss(4))
+                ' A horizontal tank (TANK_7's, its eighth line HORIZONTAL) stands as high as its
+                ' diameter, the line after its length.
+                panelHeight(n - 1) = CSng(ss(If(ss.Length > 7 AndAlso ss(7) = "HORIZONTAL", 5, 4)))
                 panelLabels(n - 1)("Tank ID").Text = "Tank ID " & ss(1)
                 panelLabels(n - 1)("Material").Text = "Material " & ss(2)
             End If

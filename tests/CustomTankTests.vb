@@ -16,14 +16,15 @@ Public Class CustomTankTests
                    Dim data As String = Ui.FreshData()
                    TankTests.SaveAs(1, "ALPHA")
                    TankTests.SaveAs(8, "BETA")
+                   TankTests.SaveAs(7, "HEAT D")
                    Forms.Form1.CUSTOMmenu.PerformClick()
                    Dim w As PROBE_GATEWAY.CUSTOM_TANKS = Forms.CUSTOM_TANKS
-                   Assert.Equal({"ALPHA  ID=1", "BETA  ID=8"}, w.ListBox1.Items.Cast(Of String)())
+                   Assert.Equal({"ALPHA  ID=1", "BETA  ID=8", "HEAT D  ID=7"}, w.ListBox1.Items.Cast(Of String)())
                    Assert.Equal("ALPHA", w.GroupBox1.Text)
                    Assert.Equal("Tank ID 1", w.Label1.Text)
                    Assert.Equal("Material WATER", w.Label3.Text)
                    Assert.Equal("BETA", w.GroupBox2.Text)
-                   Assert.False(w.GroupBox3.Visible)
+                   Assert.False(w.GroupBox4.Visible)
 
                    ' ALPHA opens in TANK_1 with its volume and mass from the calibration heights:
                    ' 36 and 12 inches give 3 feet, a cylinder 4 feet across holds 37.68 cubic feet.
@@ -54,13 +55,25 @@ Public Class CustomTankTests
                    Assert.Equal("BETA", Forms.TANK_8.Text)
                    Forms.TANK_8.Close()
 
+                   ' A tank saved from TANK_7 opens in TANK_7, a horizontal cylinder 6 feet across
+                   ' and 20 feet long: 3 feet of it is half full.
+                   SensorID = 7
+                   DoubleClickTank(2)
+                   Assert.Equal(7, CUSTOM)
+                   Dim t7 As Form = Forms.TANK_7
+                   Assert.Equal("HEAT D", t7.Text)
+                   Ui.Find(Of Timer)(t7, "Timer1").Interval = 20
+                   Ui.Pump(80)
+                   Assert.Equal("2115.07 US gal", Ui.Find(Of Label)(t7, "VMETER").Text)
+                   t7.Close()
+
                    ' Deleting BETA takes its line and its file.
                    w.ListBox1.SelectedIndex = 1
                    w.Button1.PerformClick()
-                   Assert.Equal({"ALPHA  ID=1"}, File.ReadAllLines(Path.Combine(data, "TNK_IDX.TXT")))
+                   Assert.Equal({"ALPHA  ID=1", "HEAT D  ID=7"}, File.ReadAllLines(Path.Combine(data, "TNK_IDX.TXT")))
                    Assert.False(File.Exists(Path.Combine(data, "BETA.txt")))
-                   Assert.Equal({"ALPHA  ID=1"}, w.ListBox1.Items.Cast(Of String)())
-                   Assert.False(w.GroupBox2.Visible)
+                   Assert.Equal({"ALPHA  ID=1", "HEAT D  ID=7"}, w.ListBox1.Items.Cast(Of String)())
+                   Assert.False(w.GroupBox3.Visible)
 
                    ' With nothing selected, nothing is deleted.
                    w.ListBox1.SelectedIndex = -1
@@ -79,14 +92,13 @@ Public Class CustomTankTests
                    DoubleClickTank(0)
                    Assert.Equal(2, CUSTOM)
                    Assert.Equal("ALPHA", Forms.TANK_2.Text)
-                   ' With every seven-line window open, none is left for it.
-                   For Each n As Integer In {3, 6, 7}
+                   ' With every upright window open, none is left for it: TANK_7 is a horizontal one.
+                   For Each n As Integer In {3, 6}
                        TankTests.OpenFromTanksWindow(n)
                    Next
-                   CUSTOM = 0
                    Forms.CUSTOM_TANKS.Show()
                    Assert.Equal({"Close a tank window to open ALPHA"}, Ui.Answering(Sub() DoubleClickTank(0)))
-                   Assert.Equal(0, CUSTOM)
+                   Assert.Equal(2, CUSTOM)
                End Sub)
     End Sub
 
@@ -95,7 +107,7 @@ Public Class CustomTankTests
         Ui.Run(Sub()
                    Ui.FreshData()
                    TankTests.SaveAs(1, "ALPHA")
-                   TankTests.SaveAs(2, "GAMMA")
+                   TankTests.SaveAs(7, "HEAT D")
                    SIUNITS = 0
                    Forms.CUSTOM_TANKS.Show()
                    Dim w As PROBE_GATEWAY.CUSTOM_TANKS = Forms.CUSTOM_TANKS
@@ -114,6 +126,11 @@ Public Class CustomTankTests
                    Assert.Equal(1, SIUNITS)
                    Assert.Equal("Level 0.76 m", w.Label81.Text)
                    Assert.Equal("Space 2.29 m", w.Label4.Text)
+                   ' HEAT D lies on its side: its level is measured on its 6 feet diameter.
+                   SensorID = 7
+                   Ui.Pump(80)
+                   Assert.Equal("Level 0.46 m", w.Label82.Text)
+                   Assert.Equal("Space 1.37 m", w.Label5.Text)
                End Sub)
     End Sub
 
