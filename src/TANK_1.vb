@@ -482,6 +482,7 @@ Public Class TANK_1
     Private Sub TANK_1_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Timer1.Enabled = False
         TANK1_FL = 0
+        If CUSTOM = 1 Then CUSTOM = 0
     End Sub
     ''' <summary>
     ''' This shows the edit box filled from the same file Load read. In custom mode the name and ID

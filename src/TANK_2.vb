@@ -444,6 +444,7 @@ Public Class TANK_2
     Private Sub TANK_2_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Timer1.Enabled = False
         TANK2_FL = 0
+        If CUSTOM = 2 Then CUSTOM = 0
     End Sub
 
     Private Sub Button2_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs)

@@ -481,6 +481,7 @@ Public Class TANK_3
 
     Private Sub TANK_3_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         TANK3_FL = 0
+        If CUSTOM = 3 Then CUSTOM = 0
         ' Stops the ticks so no update runs against a closed form.
         Timer1.Enabled = False
     End Sub

@@ -423,6 +423,7 @@ Public Class TANK_4
         Me.Timer1.Enabled = False
         ' This clears the open flag set at the end of loading.
         TANK4_FL = 0
+        If CUSTOM = 4 Then CUSTOM = 0
     End Sub
 
 End Class

@@ -423,6 +423,7 @@ Public Class TANK_5
         Me.Timer1.Enabled = False
         ' This clears the open flag set at the end of loading.
         TANK5_FL = 0
+        If CUSTOM = 5 Then CUSTOM = 0
     End Sub
 
 End Class

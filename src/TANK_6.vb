@@ -460,5 +460,6 @@ Public Class TANK_6
     Private Sub TANK_6_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         Me.Timer1.Enabled = False
         TANK6_FL = 0
+        If CUSTOM = 6 Then CUSTOM = 0
     End Sub
 End Class

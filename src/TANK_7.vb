@@ -445,5 +445,6 @@ Public Class TANK_7
     Private Sub TANK_7_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         Timer1.Enabled = False
         TANK7_FL = 0
+        If CUSTOM = 7 Then CUSTOM = 0
     End Sub
 End Class

@@ -588,6 +588,7 @@ Public Class TANK_8
     Private Sub TANK_8_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Timer1.Enabled = False
         TANK8_FL = 0
+        If CUSTOM = 8 Then CUSTOM = 0
     End Sub
 
 End Class

@@ -41,16 +41,24 @@ Public Class TankTests
                        Assert.Equal("NEW" & n & "  ID=" & n, File.ReadAllLines(Path.Combine(data, "TNK_IDX.TXT")).Last())
                        Assert.False(w.Visible)
 
-                       ' Opened in custom mode, UPDATE TANK DATA writes the edits back.
+                       ' Opened in custom mode, its picture opens nothing, and UPDATE TANK DATA
+                       ' writes the edits back.
                        CUSTOM = n : TNAME1 = "NEW" & n
                        w = Ui.Window("TANK_" & n)
                        w.Show()
+                       OpenFromTanksWindow(n)
+                       Assert.True(Forms.tanks.Visible)
+                       Forms.tanks.Close()
                        Ui.Find(Of Button)(w, "Button1").PerformClick()
                        Ui.Find(Of TextBox)(w, "T_MATERIAL").Text = "OIL"
                        Assert.Empty(Ui.Answering(Sub() Ui.Find(Of Button)(w, "Button2").PerformClick()))
                        Assert.Equal("OIL", File.ReadAllLines(Path.Combine(data, "NEW" & n & ".txt"))(2))
                        Assert.False(w.Visible)
-                       CUSTOM = 0
+
+                       ' Once that window closed, the picture opens it on its own file again.
+                       Assert.Equal(0, CUSTOM)
+                       Assert.True(OpenFromTanksWindow(n).Visible)
+                       Ui.Window("TANK_" & n).Close()
                    Next
                End Sub)
     End Sub
